@@ -1,0 +1,4 @@
+Partial Public Class dlgPageSetup
+	Inherits System.Windows.Forms.Form
+
+End Class
