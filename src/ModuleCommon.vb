@@ -10,33 +10,33 @@ Public Module ModuleCommon
     Function GetComparerDesc(ByVal eComparer As Enum_Comparer) As String
 
         Select Case eComparer
-            Case Enum_Comparer.Equal
+            Case Enum_Comparer.EC_Equal
                 GetComparerDesc = "等于"
-            Case Enum_Comparer.NotEqual
+            Case Enum_Comparer.EC_NotEqual
                 GetComparerDesc = "不等于"
-            Case Enum_Comparer.BigThen
+            Case Enum_Comparer.EC_Great
                 GetComparerDesc = "大于"
-            Case Enum_Comparer.BigEqual
+            Case Enum_Comparer.EC_GreatEqual
                 GetComparerDesc = "大于等于"
-            Case Enum_Comparer.LitterThen
+            Case Enum_Comparer.EC_Less
                 GetComparerDesc = "小于"
-            Case Enum_Comparer.LitterEqual
+            Case Enum_Comparer.EC_LessEqual
                 GetComparerDesc = "小于等于"
-            Case Enum_Comparer.Contain
+            Case Enum_Comparer.EC_Include
                 GetComparerDesc = "包含"
-            Case Enum_Comparer.NOTContain
+            Case Enum_Comparer.EC_NotInclude
                 GetComparerDesc = "不包含"
-            Case Enum_Comparer.Like
+            Case Enum_Comparer.EC_Like
                 GetComparerDesc = "象"
-            Case Enum_Comparer.NotLike
+            Case Enum_Comparer.EC_NotLike
                 GetComparerDesc = "不象"
-            Case Enum_Comparer.IsNull
+            Case Enum_Comparer.EC_Empty
                 GetComparerDesc = "为空"
-            Case Enum_Comparer.IsNotNull
+            Case Enum_Comparer.EC_NotEmpty
                 GetComparerDesc = "不为空"
-            Case Enum_Comparer.IsTrue
+            Case Enum_Comparer.EC_True
                 GetComparerDesc = "为真"
-            Case Enum_Comparer.IsFalse
+            Case Enum_Comparer.EC_False
                 GetComparerDesc = "为假"
             Case Else
                 GetComparerDesc = ""
@@ -59,7 +59,7 @@ Public Module ModuleCommon
         str = str + "符号"
         ' Walks every integer from Equal to IsFalse, so those members must stay contiguous. A
         ' value in a gap gets an entry with an empty label from GetComparerDesc.
-        For I = Enum_Comparer.Equal To Enum_Comparer.IsFalse
+        For I = Enum_Comparer.EC_Equal To Enum_Comparer.EC_False
             ' CType of the Long gives its decimal text. The dropdown hands that text back as
             ' ItemData when the row is chosen.
             str = str + "|" + "#" + CType(I, String) + ";" + _
@@ -75,9 +75,9 @@ Public Module ModuleCommon
     Function GetOrAndDesc(ByVal eOA As Enum_OrAnd) As String
 
         Select Case eOA
-            Case Enum_OrAnd.AND_
+            Case Enum_OrAnd.OA_And
                 GetOrAndDesc = "而且"
-            Case Enum_OrAnd.OR_
+            Case Enum_OrAnd.OA_Or
                 GetOrAndDesc = "或者"
             Case Else
                 GetOrAndDesc = ""
@@ -90,8 +90,8 @@ Public Module ModuleCommon
     ''' must be repeated in the other. The header is "或/且" and OR is listed first.
     ''' </summary>
     Function OrAndListString() As String
-        Return "或/且|#" + CType(Enum_OrAnd.OR_, String) + ";或者|#" _
-            + CType(Enum_OrAnd.AND_, String) + ";而且"
+        Return "或/且|#" + CType(Enum_OrAnd.OA_Or, String) + ";或者|#" _
+            + CType(Enum_OrAnd.OA_And, String) + ";而且"
     End Function
 
     ''' <summary>

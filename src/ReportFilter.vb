@@ -159,30 +159,30 @@ Public Class ReportFilter
                         ' to And. Numeric types keep an earlier numeric value; strings take the
                         ' text already in the cell.
                         Select Case objColumn.DataType
-                            Case Enum_ColDataType.CDT_YESNO
+                            Case Enum_ColDataType.CDT_Boolean
                                 objCondition.Value = False
                                 .Item(e.Row, Enum_Col.colValue) = "否"
-                            Case Enum_ColDataType.CDT_DATE
+                            Case Enum_ColDataType.CDT_Date
                                 objCondition.Value = Today
                                 .Item(e.Row, Enum_Col.colValue) = Format(objCondition.Value, "yyyy-MM-dd")
-                            Case Enum_ColDataType.CDT_DOUBLE
+                            Case Enum_ColDataType.CDT_Float
                                 If IsNumeric(objCondition.Value) Then
                                     objCondition.Value = Val(objCondition.Value)
                                 Else
                                     objCondition.Value = 0.0
                                 End If
                                 .Item(e.Row, Enum_Col.colValue) = IIf(objCondition.Value Is Nothing, 0, objCondition.Value)
-                            Case Enum_ColDataType.CDT_INTEGER
+                            Case Enum_ColDataType.CDT_Integer
                                 If IsNumeric(objCondition.Value) Then
                                     objCondition.Value = CInt(Val(objCondition.Value))
                                 Else
                                     objCondition.Value = 0
                                 End If
                                 .Item(e.Row, Enum_Col.colValue) = objCondition.Value
-                            Case Enum_ColDataType.CDT_TIME, Enum_ColDataType.CDT_LOOK
+                            Case Enum_ColDataType.CDT_List, Enum_ColDataType.CDT_ListNo
                                 objCondition.Value = String.Empty
                                 .Item(e.Row, Enum_Col.colValue) = String.Empty
-                            Case Enum_ColDataType.CDT_STRING
+                            Case Enum_ColDataType.CDT_Text
                                 objCondition.Value = CStr(.Item(e.Row, Enum_Col.colValue))
                         End Select
                         objCondition.OrAnd = Enum_OrAnd.OA_And
@@ -205,31 +205,31 @@ Public Class ReportFilter
                     objColumn = FilterColumns.ItemByName(objCondition.ColName)
                     If objColumn Is Nothing Then Exit Sub
                     Select Case objColumn.DataType
-                        Case Enum_ColDataType.CDT_YESNO
+                        Case Enum_ColDataType.CDT_Boolean
                             If e.SelectedIndex >= 0 Then objCondition.Value = CBool(e.ItemData)
                             If objCondition.Value Then
                                 .Item(e.Row, e.Col) = "是"
                             Else
                                 .Item(e.Row, e.Col) = "否"
                             End If
-                        Case Enum_ColDataType.CDT_DATE
+                        Case Enum_ColDataType.CDT_Date
                             ' Text that does not parse leaves the previous value, and the cell is
                             ' rewritten from it, so the cell always shows the stored value.
                             If IsDate(.Item(e.Row, e.Col)) Then objCondition.Value = CDate(.Item(e.Row, e.Col))
                             .Item(e.Row, e.Col) = Format(objCondition.Value, "yyyy-MM-dd")
-                        Case Enum_ColDataType.CDT_DOUBLE
+                        Case Enum_ColDataType.CDT_Float
                             If IsNumeric(.Item(e.Row, e.Col)) Then objCondition.Value = Val(.Item(e.Row, e.Col))
                             .Item(e.Row, e.Col) = IIf(objCondition.Value Is Nothing, 0, objCondition.Value)
-                        Case Enum_ColDataType.CDT_INTEGER
+                        Case Enum_ColDataType.CDT_Integer
                             If IsNumeric(.Item(e.Row, e.Col)) Then objCondition.Value = CInt(Val(.Item(e.Row, e.Col)))
                             .Item(e.Row, e.Col) = objCondition.Value
-                        Case Enum_ColDataType.CDT_TIME
+                        Case Enum_ColDataType.CDT_List
                             .Item(e.Row, e.Col) = e.Value
                             objCondition.Value = CStr(.Item(e.Row, e.Col))
-                        Case Enum_ColDataType.CDT_LOOK
+                        Case Enum_ColDataType.CDT_ListNo
                             .Item(e.Row, e.Col) = e.Value
                             objCondition.Value = CInt(e.ItemData)
-                        Case Enum_ColDataType.CDT_STRING
+                        Case Enum_ColDataType.CDT_Text
                             objCondition.Value = CStr(.Item(e.Row, e.Col))
                     End Select
                 Case Enum_Col.colOrAnd
@@ -249,7 +249,7 @@ Public Class ReportFilter
             If objCondition Is Nothing Then Exit Sub
             Select Case e.Col
                 Case Enum_Col.colItem
-                    .ComboList = FilterColumns(False)
+                    .ComboList = FilterColumns.ComboxString(False)
                     e.ItemData = objCondition.ColName
                 Case Enum_Col.colComparer
                     .ComboList = ComparerListString(False)

@@ -186,7 +186,7 @@ Public Class ReportSort
                 Case Enum_Col.colItem
                     sortitem = CType(Me.SortItems.ItemByEntry(e.Row), clsSortItem)
                     If sortitem Is Nothing Then Exit Sub
-                    .ComboList = SortColumns(False)
+                    .ComboList = SortColumns.ComboxString(False)
                     ' Preselects the item's current column in the list.
                     e.ItemData = sortitem.ColName
             End Select

@@ -117,15 +117,15 @@ Public Class clsColumn
             ' Any value not matched here, including one cast from an unlisted integer, describes
             ' as an empty string.
             Select Case PropertyValue("DataType")
-                Case Enum_ColDataType.CDT_DateTime
+                Case Enum_ColDataType.CDT_Date
                     Return "日期"
-                Case Enum_ColDataType.CDT_Double
+                Case Enum_ColDataType.CDT_Float
                     Return "浮点数"
                 Case Enum_ColDataType.CDT_Integer
                     Return "整数"
                 Case Enum_ColDataType.CDT_List
                     Return "列表"
-                Case Enum_ColDataType.CDT_InCodeList
+                Case Enum_ColDataType.CDT_ListNo
                     Return "内部号列表"
                 Case Enum_ColDataType.CDT_Boolean
                     Return "逻辑"

@@ -277,18 +277,18 @@ Imports ComFun
                 cColumn = cColumns.ItemByName(cCondition.ColName)
                 strFilterOne = cColumn.ColName
                 If strFilterOne <> "" Then
-                    ' This relies on the value comparers being numbered at or below CP_LessThan in
+                    ' This relies on the value comparers being numbered at or below EC_LessEqual in
                     ' Enum_Comparer. Everything after it (Like, BeginWith, null and zero tests)
                     ' goes to the Else branch, so reordering that enum moves comparers between
                     ' branches.
-                    If cCondition.comparer <= Enum_Comparer.CP_LessThan Then
+                    If cCondition.comparer <= Enum_Comparer.EC_LessEqual Then
                         ' An empty value becomes a Null test, except on Float and Boolean columns,
                         ' which still compare against the converted value. The negated comparers
                         ' turn into "Not ... Is Null".
                         If ModuleCommonFunction.IsEmptyStr(cCondition.Value) And _
                             (Not (cColumn.DataType = Enum_ColDataType.CDT_Float Or cColumn.DataType = Enum_ColDataType.CDT_Boolean)) Then
                             Select Case cCondition.comparer
-                                Case Enum_Comparer.CP_NotEqual, Enum_Comparer.CP_NotLike, Enum_Comparer.CP_NotBeginWith
+                                Case Enum_Comparer.EC_NotEqual, Enum_Comparer.EC_NotInclude, Enum_Comparer.EC_NotLike
                                     strFilterOne = "Not " & strFilterOne & " Is Null "
                                 Case Else
                                     strFilterOne &= " Is Null "
@@ -325,51 +325,51 @@ Imports ComFun
                             ' D+1", and GreaterThan starts at D+1.
                             If cColumn.DataType = Enum_ColDataType.CDT_Date Then
                                 Select Case cCondition.comparer
-                                    Case Enum_Comparer.CP_Equal
+                                    Case Enum_Comparer.EC_Equal
                                         strFilterOne = "(" & strFilterOne & " >= " & s & " And " & strFilterOne & " < " & s1 & ")"
-                                    Case Enum_Comparer.CP_NotEqual
+                                    Case Enum_Comparer.EC_NotEqual
                                         strFilterOne = "(" & strFilterOne & " < " & s & " Or " & strFilterOne & " >= " & s1 & ")"
-                                    Case Enum_Comparer.CP_GreaterThan
+                                    Case Enum_Comparer.EC_Great
                                         strFilterOne &= " >= " & s1
-                                    Case Enum_Comparer.CP_NotLessThan
+                                    Case Enum_Comparer.EC_GreatEqual
                                         strFilterOne &= " >= " & s
-                                    Case Enum_Comparer.CP_NotGreaterThan
+                                    Case Enum_Comparer.EC_Less
                                         strFilterOne &= " < " & s
-                                    Case Enum_Comparer.CP_LessThan
+                                    Case Enum_Comparer.EC_LessEqual
                                         strFilterOne &= " < " & s1
                                 End Select
                             Else
                                 Select Case cCondition.comparer
-                                    Case Enum_Comparer.CP_Equal
+                                    Case Enum_Comparer.EC_Equal
                                         strFilterOne &= " = " & s
-                                    Case Enum_Comparer.CP_NotEqual
+                                    Case Enum_Comparer.EC_NotEqual
                                         ' Rows where the column is Null are included, because a
                                         ' comparison with Null does not match in the filter.
                                         strFilterOne = "(" & strFilterOne & " <> " & s & " Or " & strFilterOne & " Is Null)"
-                                    Case Enum_Comparer.CP_GreaterThan
+                                    Case Enum_Comparer.EC_Great
                                         strFilterOne &= " > " & s
-                                    Case Enum_Comparer.CP_NotLessThan
+                                    Case Enum_Comparer.EC_GreatEqual
                                         strFilterOne &= " >= " & s
-                                    Case Enum_Comparer.CP_NotGreaterThan
+                                    Case Enum_Comparer.EC_Less
                                         strFilterOne &= " < " & s
-                                    Case Enum_Comparer.CP_LessThan
+                                    Case Enum_Comparer.EC_LessEqual
                                         strFilterOne &= " <= " & s
                                 End Select
                             End If
                         End If
                     Else
                         Select Case cCondition.comparer
-                            Case Enum_Comparer.CP_Like
+                            Case Enum_Comparer.EC_Include
                                 ' Like puts % on both sides, which matches the text anywhere.
                                 ' BeginWith only adds the trailing %.
                                 strFilterOne = strFilterOne & " Like '" & strWildCard & QuoteText(cCondition.Value) & strWildCard & "'"
-                            Case Enum_Comparer.CP_NotLike
+                            Case Enum_Comparer.EC_NotInclude
                                 strFilterOne = "Not " & strFilterOne & " Like '" & strWildCard & QuoteText(cCondition.Value) & strWildCard & "'"
-                            Case Enum_Comparer.CP_BeginWith
+                            Case Enum_Comparer.EC_Like
                                 strFilterOne = strFilterOne & " Like '" & QuoteText(cCondition.Value) & strWildCard & "'"
-                            Case Enum_Comparer.CP_NotBeginWith
+                            Case Enum_Comparer.EC_NotLike
                                 strFilterOne = "Not " & strFilterOne & " Like '" & QuoteText(cCondition.Value) & strWildCard & "'"
-                            Case Enum_Comparer.CP_isNothing
+                            Case Enum_Comparer.EC_Empty
                                 If cColumn.DataType = Enum_ColDataType.CDT_Text Or cColumn.DataType = Enum_ColDataType.CDT_List Then
                                     ' On Text and List columns an empty string also counts as no
                                     ' value.
@@ -377,15 +377,15 @@ Imports ComFun
                                 Else
                                     strFilterOne &= " Is Null"
                                 End If
-                            Case Enum_Comparer.CP_IsNotNothing
+                            Case Enum_Comparer.EC_NotEmpty
                                 If cColumn.DataType = Enum_ColDataType.CDT_Text Or cColumn.DataType = Enum_ColDataType.CDT_List Then
                                     strFilterOne = "Not " & strFilterOne & " Is Null Or " & strFilterOne & "= ''"
                                 Else
                                     strFilterOne = "Not " & strFilterOne & " Is Null"
                                 End If
-                            Case Enum_Comparer.CP_NonZero
+                            Case Enum_Comparer.EC_True
                                 strFilterOne &= " <> 0 "
-                            Case Enum_Comparer.CP_Zero
+                            Case Enum_Comparer.EC_False
                                 strFilterOne &= " = 0 "
                         End Select
                     End If
@@ -398,7 +398,7 @@ Imports ComFun
                         Select Case cCondition.OrAnd
                             Case Enum_OrAnd.OA_And
                                 strFilterOne &= " And "
-                            Case Enum_OrAnd.CP_Or
+                            Case Enum_OrAnd.OA_Or
                                 If intGroup Mod 2 = 0 Then
                                 Else
                                     strFilterOne &= ") "

@@ -506,22 +506,22 @@ Public Class clsReportFormat
                 ' The style is assigned only when the column does not already display it.
                 If Not .Cols(c).StyleDisplay.Name = style.Name Then .Cols(c).Style = style
                 Select Case col.DataType
-                    Case Enum_ColDataType.EnumCTString
+                    Case Enum_ColDataType.CDT_Text
                         style.DataType = System.Type.GetType("System.String")
-                    Case Enum_ColDataType.EnumCTInteger
+                    Case Enum_ColDataType.CDT_Integer
                         style.DataType = System.Type.GetType("System.Integer")
                         ' For Integer and Figure the format is set even when empty. For other
                         ' types, only a non-empty Format below replaces the style's format.
                         style.Format = col.Format
-                    Case Enum_ColDataType.EnumCTFigure
+                    Case Enum_ColDataType.CDT_Float
                         style.DataType = System.Type.GetType("System.Decimal")
                         style.Format = col.Format
-                    Case Enum_ColDataType.EnumCTDateTime
+                    Case Enum_ColDataType.CDT_Date
                         style.DataType = System.Type.GetType("System.DateTime")
-                    Case Enum_ColDataType.EnumCTBoolean
+                    Case Enum_ColDataType.CDT_Boolean
                         style.DataType = System.Type.GetType("System.Boolean")
                         style.ImageAlign = col.ColAlign
-                    Case Enum_ColDataType.EnumCTOther, Enum_ColDataType.EnumCTSql
+                    Case Enum_ColDataType.CDT_List, Enum_ColDataType.CDT_ListNo
                         style.DataType = System.Type.GetType("System.String")
                 End Select
                 If Not style.ForeColor.Equals(col.ForeColor) Then
@@ -634,20 +634,20 @@ Public Class clsReportFormat
                 End If
                 If Not .Cols(c).StyleDisplay.Name = style.Name Then .Cols(c).Style = style
                 Select Case col.DataType
-                    Case Enum_ColDataType.EnumCTString
+                    Case Enum_ColDataType.CDT_Text
                         style.DataType = System.Type.GetType("System.String")
-                    Case Enum_ColDataType.EnumCTInteger
+                    Case Enum_ColDataType.CDT_Integer
                         style.DataType = System.Type.GetType("System.Integer")
                         style.Format = col.Format
-                    Case Enum_ColDataType.EnumCTFigure
+                    Case Enum_ColDataType.CDT_Float
                         style.DataType = System.Type.GetType("System.Decimal")
                         style.Format = col.Format
-                    Case Enum_ColDataType.EnumCTDateTime
+                    Case Enum_ColDataType.CDT_Date
                         style.DataType = System.Type.GetType("System.DateTime")
-                    Case Enum_ColDataType.EnumCTBoolean
+                    Case Enum_ColDataType.CDT_Boolean
                         style.DataType = System.Type.GetType("System.Boolean")
                         style.ImageAlign = col.ColAlign
-                    Case Enum_ColDataType.EnumCTOther, Enum_ColDataType.EnumCTSql
+                    Case Enum_ColDataType.CDT_List, Enum_ColDataType.CDT_ListNo
                         style.DataType = System.Type.GetType("System.String")
                 End Select
                 If Not style.ForeColor.Equals(col.ForeColor) Then

@@ -1,0 +1,276 @@
+' 打印预览窗体：把 C1FlexGrid 按页面设置分页成 PrintDocument，供预览和打印。
+Imports C1.Win.C1FlexGrid
+
+Public Class frmPreview
+
+    Public Event TranslateSymbol As TranslateSymbolEventHandler
+    Public PageSetup As clsPageSetup
+    Public Flex As C1FlexGrid
+
+    Private WithEvents mDoc As Printing.PrintDocument
+    Private Const mK As Single = 100.0F / 96.0F             ' 屏幕像素 -> 1/100 英寸
+    Private mU As Single                                    ' 1/100 英寸 -> 绘图单位
+    Private mPages As New List(Of Integer())                ' 每页: 起始行, 结束行, 起始列, 结束列
+    Private mPageNo As Integer
+    Private mArea As RectangleF                             ' 页边距以内的区域
+    Private mHeader As String, mHeaderFont As Font, mHeaderColor As Color, mHeaderH As Single
+    Private mHeaderAlign As StringAlignment
+    Private mFooter As String, mFooterH As Single
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
+    ' 生成打印文档：先算好页眉页脚和分页，页数才能确定
+    Public Sub GenerateDocument()
+        mDoc = New Printing.PrintDocument
+        If Not String.IsNullOrEmpty(PageSetup.PrinterName) Then mDoc.PrinterSettings.PrinterName = PageSetup.PrinterName
+        Dim ps As Printing.PageSettings = CType(PageSetup.PageSettings.Clone, Printing.PageSettings)
+        ps.PrinterSettings = mDoc.PrinterSettings
+        mDoc.DefaultPageSettings = ps
+        If PageSetup.Caption <> "" Then mDoc.DocumentName = PageSetup.Caption
+        Dim w As Single = ps.PaperSize.Width, h As Single = ps.PaperSize.Height
+        If ps.Landscape Then w = ps.PaperSize.Height : h = ps.PaperSize.Width
+        With ps.Margins
+            mArea = New RectangleF(.Left, .Top, w - .Left - .Right, h - .Top - .Bottom)
+        End With
+
+        ' 页眉是 RTF（也可能是纯文本）：取其文字、首段对齐和字体
+        Using rtb As New RichTextBox
+            Try
+                rtb.Rtf = PageSetup.PageHeader
+            Catch
+                rtb.Text = PageSetup.PageHeader & ""
+            End Try
+            rtb.Select(0, 0)
+            mHeader = Translate(rtb.Text.TrimEnd())
+            mHeaderAlign = New StringAlignment() {StringAlignment.Near, StringAlignment.Far, StringAlignment.Center}(rtb.SelectionAlignment)
+            mHeaderFont = If(rtb.SelectionFont, rtb.Font)
+            mHeaderColor = rtb.SelectionColor
+            If mHeaderColor.IsEmpty Then mHeaderColor = Color.Black
+        End Using
+        mFooter = Translate(PageSetup.PageFooter & "")
+        mHeaderH = TextHeight(mHeader, mHeaderFont)
+        mFooterH = TextHeight(mFooter, PageSetup.PageFooterFont)
+
+        ' 分页：列按页宽分组（每组都重复固定列），行按页高分组（每页都重复固定行）
+        Dim fFixedW As Single = 0, fFixedH As Single = 0
+        For c As Integer = 0 To Flex.Cols.Fixed - 1 : fFixedW += ColW(c) : Next
+        For r As Integer = 0 To Flex.Rows.Fixed - 1 : fFixedH += RowH(r) : Next
+        Dim colSets As List(Of Integer()) = Split(Flex.Cols.Fixed, Flex.Cols.Count - 1, mArea.Width - fFixedW, AddressOf ColW)
+        Dim rowSets As List(Of Integer()) = Split(Flex.Rows.Fixed, Flex.Rows.Count - 1, BodyHeight() - fFixedH, AddressOf RowH)
+        mPages.Clear()
+        For Each cs As Integer() In colSets
+            For Each rs As Integer() In rowSets
+                mPages.Add(New Integer() {rs(0), rs(1), cs(0), cs(1)})
+            Next
+        Next
+
+        PageSetup.SetupPreview(vpPreview)
+        vpPreview.Document = mDoc
+    End Sub
+
+    ' 打印；bChoose 时先让用户选择打印机，取消则不打印
+    Public Sub DoPrint(ByVal bChoose As Boolean)
+        If bChoose Then
+            Using dlg As New PrintDialog
+                dlg.Document = mDoc
+                dlg.UseEXDialog = True
+                If dlg.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
+            End Using
+        End If
+        ' 预览控件可能把文档的 PrintController 换成了预览用的，打印时换回标准的
+        Dim pc As Printing.PrintController = mDoc.PrintController
+        mDoc.PrintController = New Printing.StandardPrintController
+        mDoc.Print()
+        mDoc.PrintController = pc
+    End Sub
+
+    Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrint.Click
+        DoPrint(True)
+    End Sub
+
+    Private Sub btnClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.Click
+        Me.Close()
+    End Sub
+
+#Region "　分页与绘制"
+    Private Sub mDoc_BeginPrint(ByVal sender As Object, ByVal e As Printing.PrintEventArgs) Handles mDoc.BeginPrint
+        mPageNo = 0
+    End Sub
+
+    Private Sub mDoc_PrintPage(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs) Handles mDoc.PrintPage
+        Dim g As Graphics = e.Graphics
+        Dim pg As Integer() = mPages(mPageNo)
+        mPageNo += 1
+        ' 预览用 Display（1/100 英寸），打印用磅：Mono 的文字只在各自原生单位下位置正确
+        mU = 1
+        If Not mDoc.PrintController.IsPreview Then g.PageUnit = GraphicsUnit.Point : mU = 0.72F
+        ' 页眉、页脚
+        DrawText(g, PageText(mHeader), mHeaderFont, mHeaderColor, New RectangleF(mArea.X, mArea.Y, mArea.Width, mHeaderH), mHeaderAlign, StringAlignment.Near)
+        With PageSetup
+            DrawText(g, PageText(mFooter), .PageFooterFont, .PageFooterForeColor, New RectangleF(mArea.X, mArea.Bottom - mFooterH, mArea.Width, mFooterH), _
+                     HAlign(.PageFooterAlign, ""), StringAlignment.Far)
+        End With
+
+        ' 本页的行、列：固定行列在前，隐藏的不算
+        Dim rows As List(Of Integer) = Shown(0, Flex.Rows.Fixed - 1, AddressOf RowH)
+        rows.AddRange(Shown(pg(0), pg(1), AddressOf RowH))
+        Dim cols As List(Of Integer) = Shown(0, Flex.Cols.Fixed - 1, AddressOf ColW)
+        cols.AddRange(Shown(pg(2), pg(3), AddressOf ColW))
+        Dim bw As Single = 0, bh As Single = 0
+        For Each c As Integer In cols : bw += ColW(c) : Next
+        For Each r As Integer In rows : bh += RowH(r) : Next
+        Dim x0 As Single = mArea.X, y As Single = mArea.Y + mHeaderH
+        If PageSetup.AlignHCenter Then x0 += (mArea.Width - bw) / 2
+        If PageSetup.AlignVCenter Then y += (BodyHeight() - bh) / 2
+        For Each r As Integer In rows
+            Dim x As Single = x0
+            For Each c As Integer In cols
+                DrawCell(g, r, c, New RectangleF(x, y, ColW(c), RowH(r)), r = rows(0), c = cols(0))
+                x += ColW(c)
+            Next
+            y += RowH(r)
+        Next
+        e.HasMorePages = mPageNo < mPages.Count
+    End Sub
+
+    ' 一个单元格：背景、文字、网格线；样式由具体到一般逐项取第一个有值的
+    Private Sub DrawCell(ByVal g As Graphics, ByVal r As Integer, ByVal c As Integer, ByVal rc As RectangleF, ByVal bFirstRow As Boolean, ByVal bFirstCol As Boolean)
+        Dim st As New List(Of CellStyle), bFixed As Boolean = r < Flex.Rows.Fixed Or c < Flex.Cols.Fixed
+        ' 列样式只用于非固定格；固定格退到 Fixed，其余退到 Normal
+        For Each s As CellStyle In New CellStyle() {Flex.GetCellStyle(r, c), Flex.Rows(r).Style, If(bFixed, Nothing, Flex.Cols(c).Style), _
+                Flex.Styles(If(bFixed, CellStyleEnum.Fixed, CellStyleEnum.Normal))}
+            If s IsNot Nothing Then st.Add(s)
+        Next
+        Dim back As Color = Color.Empty, fore As Color = Color.Empty, fnt As Font = Nothing
+        For Each s As CellStyle In st
+            If back.IsEmpty Then back = s.BackColor
+            If fore.IsEmpty Then fore = s.ForeColor
+            If fnt Is Nothing Then fnt = s.Font
+        Next
+        If Not back.IsEmpty Then Fill(g, back, rc)
+        Dim txt As String = Flex.GetDataDisplay(r, c) & ""
+        Dim rcText As RectangleF = RectangleF.Inflate(rc, -2 * mK, -1 * mK)
+        DrawText(g, txt, If(fnt, Flex.Font), If(fore.IsEmpty, Color.Black, fore), rcText, HAlign(st(0).TextAlign, txt), VAlign(st(0).TextAlign))
+        ' 网格线画在格内：右、下两边，首行补上边，首列补左边
+        With st(0).Border
+            If .Width <= 0 Then Exit Sub
+            Dim w As Single = .Width * mK
+            If .Direction <> BorderDirEnum.Vertical Then
+                Fill(g, .Color, New RectangleF(rc.Left, rc.Bottom - w, rc.Width, w))
+                If bFirstRow Then Fill(g, .Color, New RectangleF(rc.Left, rc.Top, rc.Width, w))
+            End If
+            If .Direction <> BorderDirEnum.Horizontal Then
+                Fill(g, .Color, New RectangleF(rc.Right - w, rc.Top, w, rc.Height))
+                If bFirstCol Then Fill(g, .Color, New RectangleF(rc.Left, rc.Top, w, rc.Height))
+            End If
+        End With
+    End Sub
+
+    Private Sub Fill(ByVal g As Graphics, ByVal clr As Color, ByVal rc As RectangleF)
+        Using br As New SolidBrush(clr)
+            g.FillRectangle(br, rc.X * mU, rc.Y * mU, rc.Width * mU, rc.Height * mU)
+        End Using
+    End Sub
+
+    Private Sub DrawText(ByVal g As Graphics, ByVal s As String, ByVal fnt As Font, ByVal clr As Color, ByVal rc As RectangleF, ByVal h As StringAlignment, ByVal v As StringAlignment)
+        If s = "" Then Exit Sub
+        ' 字体按绘图单位(World)给出大小，预览和打印（含 Mono）字号一致
+        Using sf As New StringFormat, br As New SolidBrush(clr), f As New Font(fnt.FontFamily, fnt.SizeInPoints * 100 / 72 * mU, fnt.Style, GraphicsUnit.World)
+            sf.Alignment = h
+            sf.LineAlignment = v
+            sf.Trimming = StringTrimming.EllipsisCharacter
+            g.DrawString(s, f, br, New RectangleF(rc.X * mU, rc.Y * mU, rc.Width * mU, rc.Height * mU), sf)
+        End Using
+    End Sub
+
+    ' TextAlignEnum 的名字 Left*/Center*/Right*/General* 与 *Top/*Center/*Bottom；General 时数字靠右
+    Private Function HAlign(ByVal a As TextAlignEnum, ByVal txt As String) As StringAlignment
+        Dim s As String = a.ToString
+        If s.StartsWith("Center") Then Return StringAlignment.Center
+        If s.StartsWith("Right") Or (s.StartsWith("General") And IsNumeric(txt)) Then Return StringAlignment.Far
+        Return StringAlignment.Near
+    End Function
+    Private Function VAlign(ByVal a As TextAlignEnum) As StringAlignment
+        Dim s As String = a.ToString
+        If s.EndsWith("Top") Then Return StringAlignment.Near
+        If s.EndsWith("Bottom") Then Return StringAlignment.Far
+        Return StringAlignment.Center
+    End Function
+
+    ' 行高、列宽（1/100 英寸），隐藏的为 0
+    Private Function RowH(ByVal r As Integer) As Single
+        If Not Flex.Rows(r).Visible Then Return 0
+        Dim h As Integer = Flex.Rows(r).Height
+        If h < 0 Then h = Flex.Rows.DefaultSize
+        Return Math.Max(h, Flex.Rows.MinSize) * mK
+    End Function
+    Private Function ColW(ByVal c As Integer) As Single
+        If Not Flex.Cols(c).Visible Then Return 0
+        Dim w As Integer = Flex.Cols(c).Width
+        If w < 0 Then w = Flex.Cols.DefaultSize
+        Return w * mK
+    End Function
+
+    ' 把 iFrom..iTo 按可用长度分段，每段至少一项
+    Private Function Split(ByVal iFrom As Integer, ByVal iTo As Integer, ByVal fAvail As Single, ByVal Size As Func(Of Integer, Single)) As List(Of Integer())
+        Dim lst As New List(Of Integer()), iStart As Integer = iFrom, f As Single = 0
+        For i As Integer = iFrom To iTo
+            If f > 0 AndAlso f + Size(i) > fAvail Then
+                lst.Add(New Integer() {iStart, i - 1})
+                iStart = i : f = 0
+            End If
+            f += Size(i)
+        Next
+        If iStart <= iTo Or lst.Count = 0 Then lst.Add(New Integer() {iStart, iTo})
+        Return lst
+    End Function
+
+    Private Function Shown(ByVal iFrom As Integer, ByVal iTo As Integer, ByVal Size As Func(Of Integer, Single)) As List(Of Integer)
+        Shown = New List(Of Integer)
+        For i As Integer = iFrom To iTo
+            If Size(i) > 0 Then Shown.Add(i)
+        Next
+    End Function
+
+    Private Function BodyHeight() As Single
+        Return mArea.Height - mHeaderH - mFooterH
+    End Function
+
+    Private Function TextHeight(ByVal s As String, ByVal fnt As Font) As Single
+        If s = "" Then Return 0
+        Return (s.Split(ControlChars.Lf).Length * fnt.GetHeight(100)) + 8
+    End Function
+#End Region
+
+#Region "　插入符号"
+    ' 页号、页数以外的 [符号] 在生成时由 TranslateSymbol 换成其结果；长的符号先换
+    Private Function Translate(ByVal s As String) As String
+        Dim syms As New List(Of String)(New String() {C_InsertTitle, C_InsertDate, C_InsertTime, C_InsertCompanyName, C_InsertPreparer, _
+            C_InsertDeptID, C_InsertDeptName, C_InsertProcID, C_InsertProcName, C_InsertMOrderID, C_InsertProdID, C_InsertProdName, _
+            C_InsertPrepareDate, C_InsertBeginDate, C_InsertEndDate, C_InsertCompleteBeginDate, C_InsertCompleteEndDate, C_InsertBeginTime, _
+            C_InsertEndTime, C_InsertPlanName, C_InsertYear, C_InsertMonth, C_InsertWorkType, C_InsertFaciID, C_InsertFaciName, _
+            C_InsertWorkGroupID, C_InsertWorkGroupName, C_InsertEmpID, C_InsertEmpName})
+        If PageSetup.InsertSymbols IsNot Nothing Then
+            For i As Integer = 0 To PageSetup.InsertSymbols.Count - 1
+                syms.Add(CType(PageSetup.InsertSymbols.Item(i), clsInsertSymbol).Symbol)
+            Next
+        End If
+        syms.Sort(Function(a, b) b.Length - a.Length)
+        For Each sym As String In syms
+            If sym = C_InsertPage Or sym = C_InsertPageCount Or Not s.Contains("[" & sym & "]") Then Continue For
+            Dim e As New TranslateSymbolEventArgs(sym)
+            RaiseEvent TranslateSymbol(Me, e)
+            s = s.Replace("[" & sym & "]", e.Result & "")
+        Next
+        Return s
+    End Function
+
+    Private Function PageText(ByVal s As String) As String
+        Return s.Replace("[" & C_InsertPage & "]", mPageNo.ToString).Replace("[" & C_InsertPageCount & "]", mPages.Count.ToString)
+    End Function
+#End Region
+
+End Class
