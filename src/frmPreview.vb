@@ -38,11 +38,7 @@ Public Class frmPreview
 
         ' 页眉是 RTF（也可能是纯文本）：取其文字、首段对齐和字体
         Using rtb As New RichTextBox
-            Try
-                rtb.Rtf = PageSetup.PageHeader
-            Catch
-                rtb.Text = PageSetup.PageHeader & ""
-            End Try
+            If (PageSetup.PageHeader & "").StartsWith("{\rtf") Then rtb.Rtf = PageSetup.PageHeader Else rtb.Text = PageSetup.PageHeader & ""
             rtb.Select(0, 0)
             mHeader = Translate(rtb.Text.TrimEnd())
             mHeaderAlign = New StringAlignment() {StringAlignment.Near, StringAlignment.Far, StringAlignment.Center}(rtb.SelectionAlignment)
@@ -123,8 +119,8 @@ Public Class frmPreview
         For Each c As Integer In cols : bw += ColW(c) : Next
         For Each r As Integer In rows : bh += RowH(r) : Next
         Dim x0 As Single = mArea.X, y As Single = mArea.Y + mHeaderH
-        If PageSetup.AlignHCenter Then x0 += (mArea.Width - bw) / 2
-        If PageSetup.AlignVCenter Then y += (BodyHeight() - bh) / 2
+        If PageSetup.AlignHCenter Then x0 += Math.Max(0, mArea.Width - bw) / 2
+        If PageSetup.AlignVCenter Then y += Math.Max(0, BodyHeight() - bh) / 2
         For Each r As Integer In rows
             Dim x As Single = x0
             For Each c As Integer In cols
