@@ -91,6 +91,7 @@ Namespace C1.Win.C1FlexGrid
             End Get
             Set(ByVal value As Util.BaseControls.BorderStyleEnum)
                 mBorderStyle = value
+                If IsHandleCreated Then RecreateHandle()
                 LayoutChanged()
             End Set
         End Property
@@ -255,7 +256,8 @@ Namespace C1.Win.C1FlexGrid
             If v Is Nothing Then Return ""
             Dim f As String = CellProp(r, c, "Format")
             If Not String.IsNullOrEmpty(f) Then
-                If TypeOf v Is String AndAlso IsNumeric(v) Then v = CDec(v)
+                Dim d As Decimal
+                If TypeOf v Is String AndAlso Decimal.TryParse(CStr(v), d) Then v = d
                 If TypeOf v Is IFormattable AndAlso Not TypeOf v Is String Then Return CType(v, IFormattable).ToString(f, Nothing)
             End If
             Return v.ToString
@@ -348,7 +350,7 @@ Namespace C1.Win.C1FlexGrid
 
 #Region "Layout"
         Friend Sub LayoutChanged()
-            If mInit OrElse Not mRedraw OrElse mRows Is Nothing OrElse mCols Is Nothing Then Return
+            If mInit OrElse Not mRedraw OrElse mRows Is Nothing OrElse mCols Is Nothing OrElse Not IsHandleCreated Then Return
             UpdateScrollBars()
             PlaceEditor()
             Invalidate()
@@ -359,18 +361,19 @@ Namespace C1.Win.C1FlexGrid
             If mCol >= mCols.Count Then mCol = mCols.Count - 1
         End Sub
 
-        Private Function BorderWidth() As Integer
-            Select Case mBorderStyle
-                Case Util.BaseControls.BorderStyleEnum.None : Return 0
-                Case Util.BaseControls.BorderStyleEnum.Fixed3D : Return 2
-            End Select
-            Return 1
-        End Function
+        ' The border is the window's own (outside the client area), as the callers' cell positions assume.
+        Protected Overrides ReadOnly Property CreateParams() As CreateParams
+            Get
+                Dim cp As CreateParams = MyBase.CreateParams
+                If mBorderStyle = Util.BaseControls.BorderStyleEnum.FixedSingle Then cp.Style = cp.Style Or &H800000
+                If mBorderStyle = Util.BaseControls.BorderStyleEnum.Fixed3D OrElse mBorderStyle = Util.BaseControls.BorderStyleEnum.Light3D Then cp.ExStyle = cp.ExStyle Or &H200
+                Return cp
+            End Get
+        End Property
 
-        ' The area the cells are drawn in: inside the border, beside the scroll bars.
+        ' The area the cells are drawn in: the client area beside the scroll bars.
         Private Function ViewRect() As Rectangle
-            Dim b As Integer = BorderWidth()
-            Return New Rectangle(b, b, Math.Max(0, ClientSize.Width - 2 * b - If(mNeedV, mVS.Width, 0)), Math.Max(0, ClientSize.Height - 2 * b - If(mNeedH, mHS.Height, 0)))
+            Return New Rectangle(0, 0, Math.Max(0, ClientSize.Width - If(mNeedV, mVS.Width, 0)), Math.Max(0, ClientSize.Height - If(mNeedH, mHS.Height, 0)))
         End Function
 
         Private Function RawRowSize(ByVal r As Integer) As Integer
@@ -420,10 +423,10 @@ Namespace C1.Win.C1FlexGrid
         End Function
 
         Private Function RowScreenY(ByVal r As Integer) As Integer
-            Return ViewRect().Y + RowTop(r) - If(r >= NoScrollRows(), mScroll.Y, 0)
+            Return RowTop(r) - If(r >= NoScrollRows(), mScroll.Y, 0)
         End Function
         Private Function ColScreenX(ByVal c As Integer) As Integer
-            Return ViewRect().X + ColLeft(c) - If(c >= NoScrollCols(), mScroll.X, 0)
+            Return ColLeft(c) - If(c >= NoScrollCols(), mScroll.X, 0)
         End Function
 
         Private Function CellRect(ByVal r As Integer, ByVal c As Integer) As Rectangle
@@ -442,7 +445,7 @@ Namespace C1.Win.C1FlexGrid
             Dim v As Rectangle = ViewRect()
             If Not v.Contains(p) Then Return
             Dim fixH As Integer = Total(True, NoScrollRows()), fixW As Integer = Total(False, NoScrollCols())
-            Dim y As Integer = p.Y - v.Y, x As Integer = p.X - v.X
+            Dim y As Integer = p.Y, x As Integer = p.X
             If y >= fixH Then y += mScroll.Y
             If x >= fixW Then x += mScroll.X
             Dim t As Integer = 0
@@ -460,8 +463,7 @@ Namespace C1.Win.C1FlexGrid
         End Sub
 
         Private Sub UpdateScrollBars()
-            Dim b As Integer = BorderWidth()
-            Dim cw As Integer = ClientSize.Width - 2 * b, ch As Integer = ClientSize.Height - 2 * b
+            Dim cw As Integer = ClientSize.Width, ch As Integer = ClientSize.Height
             Dim tw As Integer = Total(False, mCols.Count), th As Integer = Total(True, mRows.Count)
             Dim sw As Integer = SystemInformation.VerticalScrollBarWidth, sh As Integer = SystemInformation.HorizontalScrollBarHeight
             Dim needV As Boolean = th > ch
@@ -471,8 +473,8 @@ Namespace C1.Win.C1FlexGrid
             mNeedV = needV : mNeedH = needH
             mVS.Visible = needV : mHS.Visible = needH
             Dim v As Rectangle = ViewRect()
-            If needV Then mVS.SetBounds(v.Right, b, sw, v.Height)
-            If needH Then mHS.SetBounds(b, v.Bottom, v.Width, sh)
+            If needV Then mVS.SetBounds(v.Right, 0, sw, v.Height)
+            If needH Then mHS.SetBounds(0, v.Bottom, v.Width, sh)
             mScroll.Y = SetBar(mVS, needV, th - Total(True, NoScrollRows()), v.Height - Total(True, NoScrollRows()), mScroll.Y)
             mScroll.X = SetBar(mHS, needH, tw - Total(False, NoScrollCols()), v.Width - Total(False, NoScrollCols()), mScroll.X)
             mUpdatingBars = False
@@ -491,25 +493,21 @@ Namespace C1.Win.C1FlexGrid
         End Function
 
         Private Sub SetScroll(ByVal x As Integer, ByVal y As Integer)
-            Dim old As New CellRange(TopRow(), LeftCol())
+            Dim old As CellRange = TopLeft()
             Dim oldScroll As Point = mScroll
             mScroll = New Point(x, y)
             UpdateScrollBars()
             If mScroll = oldScroll Then Return
             PlaceEditor()
             Invalidate()
-            OnAfterScroll(New RangeEventArgs(old, New CellRange(TopRow(), LeftCol())))
+            OnAfterScroll(New RangeEventArgs(old, TopLeft()))
         End Sub
 
-        Private Function TopRow() As Integer
+        ' The first scrolling cell in view.
+        Private Function TopLeft() As CellRange
             Dim r, c As Integer
-            HitTest(New Point(ViewRect().X + Total(False, NoScrollCols()), ViewRect().Y + Total(True, NoScrollRows())), r, c)
-            Return r
-        End Function
-        Private Function LeftCol() As Integer
-            Dim r, c As Integer
-            HitTest(New Point(ViewRect().X + Total(False, NoScrollCols()), ViewRect().Y + Total(True, NoScrollRows())), r, c)
-            Return c
+            HitTest(New Point(Total(False, NoScrollCols()), Total(True, NoScrollRows())), r, c)
+            Return New CellRange(r, c)
         End Function
 
         ' Scrolls so that the cell shows.
@@ -534,6 +532,11 @@ Namespace C1.Win.C1FlexGrid
 
         Private Sub mStyles_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles mStyles.Changed
             Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
+            MyBase.OnHandleCreated(e)
+            LayoutChanged()
         End Sub
 
         Protected Overrides Sub OnResize(ByVal e As EventArgs)
@@ -598,33 +601,34 @@ Namespace C1.Win.C1FlexGrid
             g.Clear(BackColor)
             Dim v As Rectangle = ViewRect()
             Dim fixH As Integer = Total(True, NoScrollRows()), fixW As Integer = Total(False, NoScrollCols())
+            Dim cw(mCols.Count) As Integer
+            For c As Integer = 0 To mCols.Count - 1
+                cw(c) = ColSize(c)
+            Next
             ' Scrolling cells first, then the non-scrolling rows, columns and corner over them.
             For pass As Integer = 0 To 3
                 Dim fr As Boolean = (pass And 1) = 1, fc As Boolean = (pass And 2) = 2
-                Dim clip As Rectangle = Rectangle.FromLTRB(If(fc, v.X, v.X + fixW), If(fr, v.Y, v.Y + fixH), If(fc, v.X + fixW, v.Right), If(fr, v.Y + fixH, v.Bottom))
+                Dim clip As Rectangle = Rectangle.FromLTRB(If(fc, 0, fixW), If(fr, 0, fixH), If(fc, fixW, v.Right), If(fr, fixH, v.Bottom))
                 clip.Intersect(v)
                 If clip.Width <= 0 OrElse clip.Height <= 0 Then Continue For
                 g.SetClip(clip)
+                Dim y As Integer = If(fr, 0, fixH - mScroll.Y)
                 For r As Integer = If(fr, 0, NoScrollRows()) To If(fr, NoScrollRows(), mRows.Count) - 1
-                    Dim y As Integer = RowScreenY(r), h As Integer = RawRowSize(r)
+                    Dim h As Integer = RawRowSize(r)
                     If y >= clip.Bottom Then Exit For
-                    If h = 0 OrElse y + h <= clip.Top Then Continue For
-                    For c As Integer = If(fc, 0, NoScrollCols()) To If(fc, NoScrollCols(), mCols.Count) - 1
-                        Dim x As Integer = ColScreenX(c), w As Integer = ColSize(c)
-                        If x >= clip.Right Then Exit For
-                        If w = 0 OrElse x + w <= clip.Left Then Continue For
-                        PaintCell(g, r, c, New Rectangle(x, y, w, h))
-                    Next
+                    If h > 0 AndAlso y + h > clip.Top Then
+                        Dim x As Integer = If(fc, 0, fixW - mScroll.X)
+                        For c As Integer = If(fc, 0, NoScrollCols()) To If(fc, NoScrollCols(), mCols.Count) - 1
+                            If x >= clip.Right Then Exit For
+                            If cw(c) > 0 AndAlso x + cw(c) > clip.Left Then PaintCell(g, r, c, New Rectangle(x, y, cw(c), h))
+                            x += cw(c)
+                        Next
+                    End If
+                    y += h
                 Next
             Next
             g.ResetClip()
             If mNeedV AndAlso mNeedH Then g.FillRectangle(SystemBrushes.Control, mVS.Left, mHS.Top, mVS.Width, mHS.Height)
-            Dim all As Rectangle = ClientRectangle
-            Select Case mBorderStyle
-                Case Util.BaseControls.BorderStyleEnum.FixedSingle : ControlPaint.DrawBorder(g, all, SystemColors.WindowFrame, ButtonBorderStyle.Solid)
-                Case Util.BaseControls.BorderStyleEnum.Light3D : ControlPaint.DrawBorder3D(g, all, Border3DStyle.SunkenOuter)
-                Case Util.BaseControls.BorderStyleEnum.Fixed3D : ControlPaint.DrawBorder3D(g, all, Border3DStyle.Sunken)
-            End Select
         End Sub
 
         Private Sub PaintCell(ByVal g As Graphics, ByVal r As Integer, ByVal c As Integer, ByVal rc As Rectangle)
@@ -815,8 +819,10 @@ Namespace C1.Win.C1FlexGrid
 
         Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
             Select Case keyData And Keys.KeyCode
-                Case Keys.Up, Keys.Down, Keys.Left, Keys.Right, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown, Keys.Enter, Keys.Escape, Keys.F2, Keys.Space
+                Case Keys.Up, Keys.Down, Keys.Left, Keys.Right, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown, Keys.Enter, Keys.F2, Keys.Space
                     Return True
+                Case Keys.Escape
+                    Return mEditRow >= 0
                 Case Keys.Tab
                     Return KeyActionTab <> KeyActionEnum.None
             End Select
