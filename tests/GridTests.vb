@@ -1,0 +1,101 @@
+' PSFlexGrid editing as the panels use it, driven by mouse and keys (xdotool) on a shown form.
+Public Class GridTests
+
+    Friend Shared Sub Pump(Optional ByVal ms As Integer = 300)
+        Dim t As Date = Now.AddMilliseconds(ms)
+        Do While Now < t
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    Friend Shared Sub XDo(ByVal args As String)
+        Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False}).WaitForExit()
+        Pump()
+    End Sub
+
+    ' Clicks (count times) at a point of a control's client area.
+    Friend Shared Sub ClickAt(ByVal c As Control, ByVal p As Point, Optional ByVal count As Integer = 1)
+        p = c.PointToScreen(p)
+        XDo("mousemove " & p.X & " " & p.Y & " click --repeat " & count & " --delay 80 1")
+    End Sub
+
+    Private mForm As Form
+    Private mGrid As PSFlexGrid
+    Private mAfter As New List(Of PSEditEventArgs)
+
+    Private Sub ShowGrid(ByVal ComboList As String)
+        mForm = New Form With {.StartPosition = FormStartPosition.Manual, .Location = New Point(50, 50), .Size = New Size(300, 200)}
+        mGrid = New PSFlexGrid With {.Dock = DockStyle.Fill}
+        mGrid.Cols.Count = 3
+        mGrid.Rows.Count = 4
+        mForm.Controls.Add(mGrid)
+        AddHandler mGrid.PSBeforeEdit, Sub(s As Object, e As PSEditEventArgs) mGrid.ComboList = If(e.Col = 1, ComboList, "")
+        AddHandler mGrid.PSAfterEdit, Sub(s As Object, e As PSEditEventArgs) mAfter.Add(e)
+        mForm.Show()
+        Pump()
+    End Sub
+
+    Private Function CellCenter(ByVal r As Integer, ByVal c As Integer) As Point
+        Dim rc As Rectangle = mGrid.GetCellRect(r, c, True)
+        Return New Point(rc.X + rc.Width \ 2, rc.Y + rc.Height \ 2)
+    End Function
+
+    <Fact>
+    Public Sub TypedTextReachesPSAfterEdit()
+        ShowGrid("")
+        Try
+            ClickAt(mGrid, CellCenter(2, 1), 2)
+            XDo("type 42")
+            XDo("key Return")
+            Assert.Equal(1, mAfter.Count)
+            Assert.Equal("42", CStr(mAfter(0).Value))
+            Assert.Equal("42", CStr(mGrid(2, 1)))
+        Finally
+            mForm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PickListOpensAsDropDownAndEscapeClosesIt()
+        ShowGrid("head|#3;等于|#4;大于")
+        Try
+            ClickAt(mGrid, CellCenter(1, 1), 2)
+            Dim rc As Rectangle = mGrid.GetCellRect(1, 1, True)
+            ClickAt(mGrid, New Point(rc.Right - 5, rc.Y + rc.Height \ 2))
+            Dim drop As Form = Application.OpenForms.OfType(Of Form).Last
+            Assert.NotSame(mForm, drop)
+            ' Escape closes the list without an event.
+            XDo("key Escape")
+            Assert.False(drop.Visible)
+            Assert.Empty(mAfter)
+
+            ClickAt(mGrid, New Point(rc.Right - 5, rc.Y + rc.Height \ 2))
+            drop = Application.OpenForms.OfType(Of Form).Last
+            Dim list As PSFlexGrid = drop.Controls.OfType(Of PSFlexGrid).First
+            ClickAt(list, New Point(10, list.GetCellRect(2, 0, True).Y + 5))
+            Assert.Equal(1, mAfter.Count)
+            Assert.Equal(1, mAfter(0).SelectedIndex)
+            Assert.Equal("4", mAfter(0).ItemData)
+            Assert.Equal("大于", CStr(mAfter(0).Value))
+        Finally
+            mForm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClickingACheckCellTogglesIt()
+        ShowGrid("")
+        Try
+            mGrid.SetCellCheck(3, 2, C1.Win.C1FlexGrid.CheckEnum.Unchecked)
+            Pump()
+            Dim rc As Rectangle = mGrid.GetCellRect(3, 2, True)
+            ClickAt(mGrid, New Point(rc.X + 9, rc.Y + rc.Height \ 2))
+            Assert.Equal(C1.Win.C1FlexGrid.CheckEnum.Checked, mGrid.GetCellCheck(3, 2))
+            Assert.Equal(1, mAfter.Count)
+            Assert.Equal(2, mAfter(0).Col)
+        Finally
+            mForm.Close()
+        End Try
+    End Sub
+End Class
