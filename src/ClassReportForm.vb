@@ -1,6 +1,8 @@
 ''' <summary>
-''' Empty partial; controls and layout are built in InitializeComponent.
+''' Controls and layout are built in InitializeComponent, which the constructor calls.
 ''' </summary>
 Public Class ClassReportForm
-
+    Public Sub New()
+        InitializeComponent()
+    End Sub
 End Class
