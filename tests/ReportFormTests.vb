@@ -6,9 +6,10 @@ Public Class ReportFormTests
             f.Show()
             GridTests.Pump()
             Assert.Equal(5, f.Controls.Count)
-            Assert.True(f.C1FlexGrid1.Visible)
-            Assert.Equal(10, f.C1FlexGrid1.Cols.Count)
-            Assert.Equal("C1Combo1", f.C1Combo1.Text)
+            Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = f.Controls("C1FlexGrid1")
+            Assert.True(grid.Visible)
+            Assert.Equal(10, grid.Cols.Count)
+            Assert.Equal("C1Combo1", f.Controls("C1Combo1").Text)
             f.Close()
         End Using
     End Sub
