@@ -417,7 +417,7 @@ Public Class clsReportFormat
         ' Col is a grid column index, and DisplayColumns is looked up one-based: Col 0 reads item
         ' 1. Without Col, every display column copies its width by column name.
         If Col > -1 Then
-            Report.PageSetup.FlexFormat.DisplayColumns.ItemByCol(Col + 1).Width = vs.Cols(Col).Width
+            Report.PageSetup.FlexFormat.DisplayColumns.ItemByEntry(Col + 1).Width = vs.Cols(Col).Width
             Exit Sub
         End If
         For Each column As clsColumn In Report.PageSetup.FlexFormat.DisplayColumns
@@ -509,7 +509,7 @@ Public Class clsReportFormat
                     Case Enum_ColDataType.CDT_Text
                         style.DataType = System.Type.GetType("System.String")
                     Case Enum_ColDataType.CDT_Integer
-                        style.DataType = System.Type.GetType("System.Integer")
+                        style.DataType = System.Type.GetType("System.Int32")
                         ' For Integer and Figure the format is set even when empty. For other
                         ' types, only a non-empty Format below replaces the style's format.
                         style.Format = col.Format
@@ -637,7 +637,7 @@ Public Class clsReportFormat
                     Case Enum_ColDataType.CDT_Text
                         style.DataType = System.Type.GetType("System.String")
                     Case Enum_ColDataType.CDT_Integer
-                        style.DataType = System.Type.GetType("System.Integer")
+                        style.DataType = System.Type.GetType("System.Int32")
                         style.Format = col.Format
                     Case Enum_ColDataType.CDT_Float
                         style.DataType = System.Type.GetType("System.Decimal")

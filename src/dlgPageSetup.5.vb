@@ -610,6 +610,8 @@ Partial Public Class dlgPageSetup
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 utxtFooter.Font = .Font
                 utxtFooter.ForeColor = .Color
+                PageFooterFont = .Font
+                PageFooterForeColor = .Color
             End If
         End With
     End Sub

@@ -60,6 +60,14 @@ Partial Public Class dlgPageSetup
         PageHeader = rtfHeader.Rtf
     End Sub
 
+    Private Sub rtfHeader_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rtfHeader.VisibleChanged
+        ' Mono drops the formatting of a header put in while the editor was hidden when the editor is
+        ' first shown, so the header is put back once then.
+        If Not rtfHeader.Visible Then Exit Sub
+        RemoveHandler rtfHeader.VisibleChanged, AddressOf rtfHeader_VisibleChanged
+        rtfHeader.Rtf = PageHeader
+    End Sub
+
     Private Sub ucmbFont_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucmbFont.SelectionChanged
         Dim f As Font = rtfHeader.SelectionFont
         ' Only the family changes; the size, style and unit of the selection are kept.
@@ -378,7 +386,9 @@ Partial Public Class dlgPageSetup
 #Region "OK Cancel"
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' FlexFormat and the public page fields are changed in place as each control changes;
-        ' these handlers only report the choice to the caller.
+        ' these handlers only report the choice to the caller. The header is read once more, since
+        ' under Mono a change of font or style alone raises no TextChanged.
+        PageHeader = rtfHeader.Rtf
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub

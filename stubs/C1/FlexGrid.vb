@@ -19,6 +19,7 @@ Namespace C1.Win.C1FlexGrid
         Private mEditRow As Integer = -1    ' cell being edited, -1 when none
         Private mEditCol As Integer = -1
         Private mButtonMode As Boolean      ' editing shows the cell button instead of a text box
+        Private mSizingCol As Integer = -1  ' the column being sized by the mouse
         Private mColumnInfo As String = ""
         Private mBorderStyle As Util.BaseControls.BorderStyleEnum = Util.BaseControls.BorderStyleEnum.FixedSingle
         Private mRedraw As Boolean = True
@@ -902,12 +903,26 @@ Namespace C1.Win.C1FlexGrid
             Dim r, c As Integer
             HitTest(e.Location, r, c)
             If r < 0 Then Return
+            ' A press on a column's right edge in a fixed row starts sizing that column.
+            If r < mRows.Fixed Then
+                If e.X >= CellRect(r, c).Right - 3 Then mSizingCol = c : Return
+                If e.X <= CellRect(r, c).Left + 2 AndAlso c > 0 Then mSizingCol = c - 1 : Return
+            End If
             If mButtonMode AndAlso r = mEditRow AndAlso c = mEditCol AndAlso ButtonRect(CellRect(r, c)).Contains(e.Location) Then
                 OnCellButtonClick(New RowColEventArgs(r, c))
                 Return
             End If
             If Not IsDataCell(r, c) OrElse Not SelectCell(r, c) Then Return
             If IsCheckCell(r, c) AndAlso Rectangle.Inflate(CheckRect(r, c, CellRect(r, c)), 3, 3).Contains(e.Location) Then ToggleCheck(r, c)
+        End Sub
+
+        Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            If mSizingCol >= 0 Then mCols(mSizingCol).Width = Math.Max(1, e.X - ColScreenX(mSizingCol))
+        End Sub
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            mSizingCol = -1
         End Sub
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
