@@ -37,7 +37,7 @@ Public Class PageSetupTests
         Return f.Controls.Find(Name, True)(0)
     End Function
 
-    ' A colour or font dialog of Mono: picks through its own controls and presses OK.
+    ' Presses OK on a colour or font dialog of Mono.
     Private Shared Sub PressOK(ByVal f As Form)
         f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
     End Sub
