@@ -244,13 +244,13 @@ Friend Class FormMessageFilter
         End Set
     End Property
     Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
-        If PopupForm Is Nothing = False Then ' Our dropdown is opened?
+        If PopupForm Is Nothing = False AndAlso PopupForm.Visible Then ' Our dropdown is opened?
             ' Was the mouse pressed?
             Select Case m.Msg
 
                 ' Button-down presses in both client and non-client areas.
                 Case WM_LBUTTONDOWN, WM_RBUTTONDOWN, WM_MBUTTONDOWN, WM_NCLBUTTONDOWN, WM_NCRBUTTONDOWN, WM_NCMBUTTONDOWN
-
+                    OnMouseDown()
             End Select
         End If
         ' Always False, so no message is ever consumed here.
