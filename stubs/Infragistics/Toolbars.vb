@@ -308,6 +308,7 @@ Namespace Infragistics.Win.UltraWinToolbars
         Private mCtl As Control
         Private WithEvents mGrip As Panel
         Private mTorn As Boolean
+        Private mOpenBefore As New List(Of Form)   ' forms open before this one; any later one was opened from here
 
         Public Sub New(ByVal tool As PopupControlContainerTool, ByVal host As Form, ByVal ctl As Control, ByVal allowTear As Boolean)
             mTool = tool : mHost = host : mCtl = ctl
@@ -338,6 +339,9 @@ Namespace Infragistics.Win.UltraWinToolbars
                 gh = mGrip.Height
             End If
             ClientSize = New Size(ctl.Width + 2, ctl.Height + 2 + gh)
+            For Each f As Form In Application.OpenForms
+                mOpenBefore.Add(f)
+            Next
             Application.AddMessageFilter(Me)
         End Sub
 
@@ -347,11 +351,7 @@ Namespace Infragistics.Win.UltraWinToolbars
             Dim c As Control = Control.FromChildHandle(m.HWnd)
             Dim f As Form = Nothing
             If c IsNot Nothing Then f = c.FindForm()
-            If f Is Nothing OrElse mTorn OrElse Not Enabled Then Return False
-            Do While f IsNot Nothing
-                If f Is Me Then Return False
-                f = f.Owner
-            Loop
+            If f Is Nothing OrElse mTorn OrElse Not Enabled OrElse Not mOpenBefore.Contains(f) Then Return False
             BeginInvoke(New MethodInvoker(AddressOf Close))
             Return False
         End Function
@@ -382,6 +382,7 @@ Namespace Infragistics.Win.UltraWinToolbars
         Private Sub CloseIfInactive()
             ' A modal dialog opened from the panel disables this window; the drop-down stays then.
             If IsDisposed OrElse mTorn OrElse Not Enabled OrElse Form.ActiveForm Is Me Then Exit Sub
+            If Form.ActiveForm IsNot Nothing AndAlso Not mOpenBefore.Contains(Form.ActiveForm) Then Exit Sub
             Close()
         End Sub
 
