@@ -270,4 +270,22 @@ Public Class ReportFilter
         End With
     End Sub
 
+    Private Sub vs_BeforeEdit(ByVal sender As Object, ByVal e As RowColEventArgs) Handles vs.BeforeEdit
+        Dim objCondition As clsCondition
+        Dim objColumn As clsColumn
+        Dim objArgs As LookColValueEventArgs
+        ' The value of a lookup column comes from the host instead of an editor.
+        If e.Col <> Enum_Col.colValue Then Exit Sub
+        objCondition = FilterConditions.ItemByEntry(e.Row)
+        If objCondition Is Nothing Then Exit Sub
+        objColumn = FilterColumns.ItemByName(objCondition.ColName)
+        If objColumn Is Nothing OrElse Not objColumn.Lookup Then Exit Sub
+        e.Cancel = True
+        objArgs = New LookColValueEventArgs(objColumn.ColName)
+        RaiseEvent LookupColValue(Me, objArgs)
+        If objArgs.bCancel Then Exit Sub
+        objCondition.Value = objArgs.Value
+        vs.Item(e.Row, e.Col) = objArgs.Value
+    End Sub
+
 End Class
