@@ -81,18 +81,18 @@ Imports ComFun
             End If
         Next
         If Not ReportForm Is Nothing Then
-            c = GetChildControl(ReportForm, "Report_Filter")
+            c = GetChildControl(ReportForm, "dlgFilter")
             If Not c Is Nothing Then
                 CType(c, ReportFilter).FilterColumns = FilterColumns
                 CType(c, ReportFilter).FilterConditions = FilterConditions
                 CType(c, ReportFilter).Display()
             End If
-            c = GetChildControl(ReportForm, "Report_Find")
+            c = GetChildControl(ReportForm, "dlgFind")
             If Not c Is Nothing Then
                 CType(c, ReportFind).FindString = FindString
-                CType(c, ReportFilter).Display()
+                CType(c, ReportFind).Display()
             End If
-            c = GetChildControl(ReportForm, "Report_Sort")
+            c = GetChildControl(ReportForm, "dlgSort")
             If Not c Is Nothing Then
                 CType(c, ReportSort).SortColumns = SortColumns
                 CType(c, ReportSort).SortItems = SortItems
