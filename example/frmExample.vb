@@ -129,7 +129,7 @@ Public Class frmExample
                 Exit Sub
             End If
         Next
-        Alert("找不到“" & f.FindString & "”。")
+        Alert("找不到「" & f.FindString & "」。")
     End Sub
 
     ' The lookup column's value is picked from a short list.
