@@ -11,6 +11,8 @@ Public Class frmExample
     Private mView As DataView
 
     Public Shared Sub Main()
+        ' An error in a handler is shown and the program goes on.
+        AddHandler Application.ThreadException, Sub(s, e) AlertError(e.Exception)
         Application.Run(New frmExample)
     End Sub
 
@@ -207,7 +209,7 @@ Public Class frmExample
     End Function
 
     Private Function PropNames(ByVal ctl As Control) As String()
-        If ctl Is mGrid Then Return New String() {"Name", "Width", "ExtendLastCol", "Location", "BackColor"}
+        If ctl Is mGrid Then Return New String() {"Name", "Row", "ExtendLastCol", "BackColor"}
         Return New String() {"Text", "Height", "TopMost", "Location", "BackColor"}
     End Function
 
