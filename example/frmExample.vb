@@ -63,8 +63,13 @@ Public Class frmExample
             .FlexFormat.FixedRows = 2
         End With
         mFormat.SetupFlex(mGrid)
-        mFormat.DockToForm(Me)
         FillGrid()
+    End Sub
+
+    ' The panels are docked once the form exists, so each one loads before Display fills it.
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        MyBase.OnLoad(e)
+        mFormat.DockToForm(Me)
     End Sub
 
     Private Function AddTool(ByVal tools As ToolsCollection, ByVal tool As ToolBase, ByVal caption As String) As ToolBase

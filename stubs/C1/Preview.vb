@@ -25,8 +25,10 @@ Namespace C1.Win.C1Preview
 
     ' Shows the pages of Document one below the other, as wide as the control.
     ' Pages are rendered by PageRenderer because Mono's own preview does not turn landscape pages.
+    ' It scrolls with its own scroll bar: Mono's AutoScroll throws on some sizes.
     Public Class C1PrintPreviewControl
-        Inherits ScrollableControl
+        Inherits Control
+        Private WithEvents mBar As New VScrollBar With {.Dock = DockStyle.Right}
         Private mPane As C1PreviewPane
         Private mDoc As PrintDocument
         Private mPages As New List(Of Bitmap)
@@ -35,7 +37,7 @@ Namespace C1.Win.C1Preview
             mPane = New C1PreviewPane(Me)
             SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
             BackColor = SystemColors.AppWorkspace
-            AutoScroll = True
+            Controls.Add(mBar)
         End Sub
 
         Public ReadOnly Property PreviewPane() As C1PreviewPane
@@ -80,7 +82,7 @@ Namespace C1.Win.C1Preview
         End Sub
 
         Private Function Scale(ByVal b As Bitmap) As Single
-            Return Math.Max(0.05F, CSng(ClientSize.Width - 24) / b.Width)
+            Return Math.Max(0.05F, CSng(ClientSize.Width - mBar.Width - 24) / b.Width)
         End Function
 
         Protected Overrides Sub OnResize(ByVal e As EventArgs)
@@ -89,13 +91,24 @@ Namespace C1.Win.C1Preview
             For Each b As Bitmap In mPages
                 h += CInt(b.Height * Scale(b)) + 12
             Next
-            AutoScrollMinSize = New Size(0, h)
+            mBar.LargeChange = Math.Max(1, ClientSize.Height)
+            mBar.Maximum = Math.Max(0, h - 1)
+            mBar.Value = Math.Min(mBar.Value, Math.Max(0, h - mBar.LargeChange))
             Invalidate()
+        End Sub
+
+        Private Sub mBar_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles mBar.ValueChanged
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
+            MyBase.OnMouseWheel(e)
+            mBar.Value = Math.Max(0, Math.Min(mBar.Value - e.Delta, mBar.Maximum - mBar.LargeChange + 1))
         End Sub
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             MyBase.OnPaint(e)
-            Dim y As Integer = 12 + AutoScrollPosition.Y
+            Dim y As Integer = 12 - mBar.Value
             For Each b As Bitmap In mPages
                 Dim r As New Rectangle(12, y, CInt(b.Width * Scale(b)), CInt(b.Height * Scale(b)))
                 e.Graphics.FillRectangle(Brushes.DimGray, r.X + 3, r.Y + 3, r.Width, r.Height)
