@@ -181,6 +181,8 @@ Namespace C1.Win.C1Command
                 If cmd.Pressed OrElse i = mDown Then
                     e.Graphics.FillRectangle(SystemBrushes.ControlLight, r)
                     ControlPaint.DrawBorder3D(e.Graphics, r, Border3DStyle.SunkenOuter)
+                Else
+                    ControlPaint.DrawBorder3D(e.Graphics, r, Border3DStyle.RaisedInner)
                 End If
                 Dim img As Image = cmd.GetImage(ImageList)
                 If img IsNot Nothing Then
