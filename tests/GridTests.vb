@@ -11,13 +11,13 @@ Public Class GridTests
 
     Friend Shared Sub XDo(ByVal args As String)
         Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False}).WaitForExit()
-        Pump()
+        Pump(400)
     End Sub
 
     ' Clicks (count times) at a point of a control's client area.
     Friend Shared Sub ClickAt(ByVal c As Control, ByVal p As Point, Optional ByVal count As Integer = 1)
         p = c.PointToScreen(p)
-        XDo("mousemove " & p.X & " " & p.Y & " click --repeat " & count & " --delay 80 1")
+        XDo("mousemove " & p.X & " " & p.Y & " click " & If(count > 1, "--repeat " & count & " --delay 80 ", "") & "1")
     End Sub
 
     Private mForm As Form

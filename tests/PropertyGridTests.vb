@@ -38,36 +38,16 @@ Public Class PropertyGridTests
         e.Cancel = KeepPopup
     End Sub
 
-    Private Shared Sub Pump(ByVal ms As Integer)
-        Dim until As Date = Now.AddMilliseconds(ms)
-        Do While Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-    End Sub
-
-    Private Shared Sub XDo(ByVal args As String)
-        Using p As Process = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
-        Pump(400)
-    End Sub
-
-    Private Shared Sub ClickAt(ByVal c As Control, ByVal x As Integer, ByVal y As Integer)
-        Dim p As Point = c.PointToScreen(New Point(x, y))
-        XDo("mousemove " & p.X & " " & p.Y & " click 1")
-    End Sub
-
     ' Clicks a cell of a grid, at its middle or dx pixels from its right edge.
     Private Shared Sub ClickCell(ByVal g As PSFlexGrid, ByVal r As Integer, ByVal c As Integer, Optional ByVal dx As Integer = 0)
         Dim rc As Rectangle = g.GetCellRect(r, c, True)
-        ClickAt(g, If(dx = 0, rc.X + rc.Width \ 2, rc.Right - dx), rc.Y + rc.Height \ 2)
+        GridTests.ClickAt(g, New Point(If(dx = 0, rc.X + rc.Width \ 2, rc.Right - dx), rc.Y + rc.Height \ 2))
     End Sub
 
     Private Sub TypeInCell(ByVal r As Integer, ByVal text As String)
         ClickCell(Grid, r, 1)
-        XDo("type --delay 30 " & text)
-        XDo("key Return")
+        GridTests.XDo("type --delay 30 " & text)
+        GridTests.XDo("key Return")
     End Sub
 
     Private Function ShowPopup() As Form
@@ -76,7 +56,7 @@ Public Class PropertyGridTests
         Pop.ShowPopup()
         Pop.RefreshProp("button1")
         Owner.OwnedForms(0).Location = New Point(400, 300)
-        Pump(500)
+        GridTests.Pump(500)
         Return Owner.OwnedForms(0)
     End Function
 
@@ -97,7 +77,7 @@ Public Class PropertyGridTests
 
             ' 否 (No) from the boolean pick list under the cell button.
             ClickCell(Grid, 3, 1)
-            XDo("key Return")
+            GridTests.XDo("key Return")
             ClickCell(Grid, 3, 1, 6)
             Dim list As Form = Application.OpenForms.Cast(Of Form).First(Function(f) f.GetType.Name = "MultiColumnDropDown")
             ClickCell(CType(list.Controls(0), PSFlexGrid), 1, 0)
@@ -110,7 +90,7 @@ Public Class PropertyGridTests
 
             ' Choosing a colour sets the picker's Color; the cell then shows a swatch of it.
             ClickCell(Grid, 5, 1)
-            XDo("key Return")
+            GridTests.XDo("key Return")
             Grid.Controls.OfType(Of Infragistics.Win.UltraWinEditors.UltraColorPicker).Single.Color = Color.Red
             Assert.Equal(Color.Red, After("BackColor"))
             ClickCell(Grid, 1, 0)
@@ -126,8 +106,8 @@ Public Class PropertyGridTests
             Assert.Equal(120, After("Width"))
             Assert.Equal(120, Props(1).PropertyValue)
             ClickCell(Grid, 4, 0)
-            XDo("type x")
-            XDo("key Return")
+            GridTests.XDo("type x")
+            GridTests.XDo("key Return")
             Assert.Equal("Location", Grid(4, 0))
         Finally
             CloseAll()
@@ -152,14 +132,14 @@ Public Class PropertyGridTests
         Dim popup As Form = ShowPopup()
         Try
             KeepPopup = True
-            ClickAt(Owner, 20, 20)
+            GridTests.ClickAt(Owner, New Point(20, 20))
             Assert.True(popup.Visible)
 
             ' Hiding stores its place, size and splitter for the next popup, as in the next run.
             popup.Bounds = New Rectangle(420, 330, 300, 360)
             popup.Controls.OfType(Of Splitter).Single.SplitPosition = 250
             KeepPopup = False
-            ClickAt(Owner, 20, 20)
+            GridTests.ClickAt(Owner, New Point(20, 20))
             Assert.False(popup.Visible)
             Assert.False(Pop.PopupShowing)
             Dim NextPop As New clsPopupPropertyGrid
