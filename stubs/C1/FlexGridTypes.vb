@@ -467,34 +467,32 @@ Namespace C1.Win.C1FlexGrid
         End Function
     End Class
 
-    Public Class RowCollection
-        Private mGrid As C1FlexGrid
-        Private mList As New List(Of Row)
+    ' What the rows and the columns share: the list, its count, the fixed and frozen counts and the
+    ' default size.
+    Public MustInherit Class RowColCollection(Of T)
+        Protected mGrid As C1FlexGrid
+        Protected mList As New List(Of T)
         Private mFixed As Integer = 1
         Private mFrozen As Integer
-        Private mDefault As Integer = 18
-        Private mMin As Integer
+        Private mDefault As Integer
 
-        Friend Sub New(ByVal g As C1FlexGrid)
+        Friend Sub New(ByVal g As C1FlexGrid, ByVal defaultSize As Integer)
             mGrid = g
+            mDefault = defaultSize
         End Sub
 
-        Friend Function IndexOf(ByVal r As Row) As Integer
-            Return mList.IndexOf(r)
+        Protected MustOverride Function NewItem() As T
+
+        Friend Function IndexOf(ByVal x As T) As Integer
+            Return mList.IndexOf(x)
         End Function
-        Friend Sub Insert(ByVal i As Integer, ByVal r As Row)
-            mList.Insert(i, r)
-        End Sub
-        Friend Sub RemoveAt(ByVal i As Integer)
-            mList.RemoveAt(i)
-        End Sub
 
-        Default Public ReadOnly Property Item(ByVal i As Integer) As Row
+        Default Public ReadOnly Property Item(ByVal i As Integer) As T
             Get
                 Return mList(i)
             End Get
         End Property
-        ' Growing adds empty rows at the end, shrinking drops the last ones.
+        ' Growing adds empty ones at the end, shrinking drops the last ones.
         Public Property Count() As Integer
             Get
                 Return mList.Count
@@ -502,7 +500,7 @@ Namespace C1.Win.C1FlexGrid
             Set(ByVal value As Integer)
                 mGrid.CancelEditing()
                 While mList.Count < value
-                    mList.Add(New Row(mGrid))
+                    mList.Add(NewItem())
                 End While
                 If mList.Count > value Then mList.RemoveRange(value, mList.Count - value)
                 mGrid.ClampCursor()
@@ -519,7 +517,7 @@ Namespace C1.Win.C1FlexGrid
                 mGrid.LayoutChanged()
             End Set
         End Property
-        ' Data rows below the fixed ones that do not scroll.
+        ' Those after the fixed ones that do not scroll.
         Public Property Frozen() As Integer
             Get
                 Return mFrozen
@@ -538,6 +536,26 @@ Namespace C1.Win.C1FlexGrid
                 mGrid.LayoutChanged()
             End Set
         End Property
+    End Class
+
+    Public Class RowCollection
+        Inherits RowColCollection(Of Row)
+        Private mMin As Integer
+
+        Friend Sub New(ByVal g As C1FlexGrid)
+            MyBase.New(g, 18)
+        End Sub
+        Protected Overrides Function NewItem() As Row
+            Return New Row(mGrid)
+        End Function
+
+        Friend Sub Insert(ByVal i As Integer, ByVal r As Row)
+            mList.Insert(i, r)
+        End Sub
+        Friend Sub RemoveAt(ByVal i As Integer)
+            mList.RemoveAt(i)
+        End Sub
+
         Public Property MinSize() As Integer
             Get
                 Return mMin
@@ -550,19 +568,15 @@ Namespace C1.Win.C1FlexGrid
     End Class
 
     Public Class ColumnCollection
-        Private mGrid As C1FlexGrid
-        Private mList As New List(Of Column)
-        Private mFixed As Integer = 1
-        Private mFrozen As Integer
-        Private mDefault As Integer = 75
+        Inherits RowColCollection(Of Column)
 
         Friend Sub New(ByVal g As C1FlexGrid)
-            mGrid = g
+            MyBase.New(g, 75)
         End Sub
-
-        Friend Function IndexOf(ByVal c As Column) As Integer
-            Return mList.IndexOf(c)
+        Protected Overrides Function NewItem() As Column
+            Return New Column(mGrid)
         End Function
+
         Friend Function IndexOfName(ByVal name As String, ByVal mustExist As Boolean) As Integer
             For i As Integer = 0 To mList.Count - 1
                 If String.Compare(mList(i).Name, name, True) = 0 Then Return i
@@ -571,60 +585,13 @@ Namespace C1.Win.C1FlexGrid
             Return -1
         End Function
 
-        Default Public ReadOnly Property Item(ByVal i As Integer) As Column
-            Get
-                Return mList(i)
-            End Get
-        End Property
         ' Nothing for an unknown name.
-        Default Public ReadOnly Property Item(ByVal name As String) As Column
+        Default Public Overloads ReadOnly Property Item(ByVal name As String) As Column
             Get
                 Dim i As Integer = IndexOfName(name, False)
                 If i < 0 Then Return Nothing
                 Return mList(i)
             End Get
-        End Property
-        Public Property Count() As Integer
-            Get
-                Return mList.Count
-            End Get
-            Set(ByVal value As Integer)
-                mGrid.CancelEditing()
-                While mList.Count < value
-                    mList.Add(New Column(mGrid))
-                End While
-                If mList.Count > value Then mList.RemoveRange(value, mList.Count - value)
-                mGrid.ClampCursor()
-                mGrid.LayoutChanged()
-            End Set
-        End Property
-        Public Property Fixed() As Integer
-            Get
-                Return mFixed
-            End Get
-            Set(ByVal value As Integer)
-                mFixed = value
-                If Count < value Then Count = value
-                mGrid.LayoutChanged()
-            End Set
-        End Property
-        Public Property Frozen() As Integer
-            Get
-                Return mFrozen
-            End Get
-            Set(ByVal value As Integer)
-                mFrozen = value
-                mGrid.LayoutChanged()
-            End Set
-        End Property
-        Public Property DefaultSize() As Integer
-            Get
-                Return mDefault
-            End Get
-            Set(ByVal value As Integer)
-                mDefault = value
-                mGrid.LayoutChanged()
-            End Set
         End Property
     End Class
 
