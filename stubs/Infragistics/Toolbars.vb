@@ -86,28 +86,17 @@ Namespace Infragistics.Win.UltraWinToolbars
         End Sub
     End Class
 
-    Public Class UltraToolbarsCollection
-        Private mList As New List(Of UltraToolbar)
-        Private mManager As UltraToolbarsManager
+    ' Items found by key (Nothing when none has it) or by index.
+    Public MustInherit Class KeyedList(Of T)
+        Protected mList As New List(Of T)
+        Protected MustOverride Function KeyOf(ByVal item As T) As String
 
-        Friend Sub New(ByVal manager As UltraToolbarsManager)
-            mManager = manager
-        End Sub
-
-        Public Function Add(ByVal key As String) As UltraToolbar
-            Dim tb As New UltraToolbar(key, mManager)
-            mList.Add(tb)
-            mManager.AttachStrip(tb)
-            Return tb
-        End Function
-
-        ' Nothing when no toolbar has the key.
-        Default Public ReadOnly Property Item(ByVal key As String) As UltraToolbar
+        Default Public ReadOnly Property Item(ByVal key As String) As T
             Get
-                Return mList.Find(Function(t) t.Key = key)
+                Return mList.Find(Function(x) KeyOf(x) = key)
             End Get
         End Property
-        Default Public ReadOnly Property Item(ByVal index As Integer) As UltraToolbar
+        Default Public ReadOnly Property Item(ByVal index As Integer) As T
             Get
                 Return mList(index)
             End Get
@@ -117,6 +106,26 @@ Namespace Infragistics.Win.UltraWinToolbars
                 Return mList.Count
             End Get
         End Property
+    End Class
+
+    Public Class UltraToolbarsCollection
+        Inherits KeyedList(Of UltraToolbar)
+        Private mManager As UltraToolbarsManager
+
+        Friend Sub New(ByVal manager As UltraToolbarsManager)
+            mManager = manager
+        End Sub
+
+        Protected Overrides Function KeyOf(ByVal item As UltraToolbar) As String
+            Return item.Key
+        End Function
+
+        Public Function Add(ByVal key As String) As UltraToolbar
+            Dim tb As New UltraToolbar(key, mManager)
+            mList.Add(tb)
+            mManager.AttachStrip(tb)
+            Return tb
+        End Function
     End Class
 
     ' A menu bar.
@@ -137,7 +146,7 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     ' The tools of a toolbar or of a menu.
     Public Class ToolsCollection
-        Private mList As New List(Of ToolBase)
+        Inherits KeyedList(Of ToolBase)
         Private mOwner As Object
         Private mItems As ToolStripItemCollection
 
@@ -146,29 +155,16 @@ Namespace Infragistics.Win.UltraWinToolbars
             mItems = items
         End Sub
 
+        Protected Overrides Function KeyOf(ByVal item As ToolBase) As String
+            Return item.Key
+        End Function
+
         Public Function Add(ByVal tool As ToolBase) As ToolBase
             tool.mOwner = mOwner
             mList.Add(tool)
             mItems.Add(tool.Item)
             Return tool
         End Function
-
-        ' Nothing when no tool has the key.
-        Default Public ReadOnly Property Item(ByVal key As String) As ToolBase
-            Get
-                Return mList.Find(Function(t) t.Key = key)
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ToolBase
-            Get
-                Return mList(index)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return mList.Count
-            End Get
-        End Property
     End Class
 
     ' Settings of a tool: the caption shown (the key until set), enabled, visible.
