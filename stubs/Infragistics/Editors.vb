@@ -65,13 +65,8 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Property BorderStyle As UIElementBorderStyle
 
         Private Sub ApplyAppearance() Handles mAppearance.Changed
-            If Not mAppearance.BackColor.IsEmpty Then BackColor = mAppearance.BackColor
-            If Not mAppearance.ForeColor.IsEmpty Then ForeColor = mAppearance.ForeColor
-            Select Case mAppearance.TextHAlign
-                Case HAlign.Center : mBox.TextAlign = HorizontalAlignment.Center
-                Case HAlign.Right : mBox.TextAlign = HorizontalAlignment.Right
-                Case Else : mBox.TextAlign = HorizontalAlignment.Left
-            End Select
+            mAppearance.ApplyColors(Me)
+            mBox.TextAlign = mAppearance.TextAlign(HorizontalAlignment.Left)
             PerformLayout()
         End Sub
 
@@ -306,13 +301,8 @@ Namespace Infragistics.Win.UltraWinEditors
         End Property
 
         Private Sub ApplyAppearance() Handles mAppearance.Changed
-            If Not mAppearance.BackColor.IsEmpty Then BackColor = mAppearance.BackColor
-            If Not mAppearance.ForeColor.IsEmpty Then ForeColor = mAppearance.ForeColor
-            Select Case mAppearance.TextHAlign
-                Case HAlign.Left : TextAlign = HorizontalAlignment.Left
-                Case HAlign.Center : TextAlign = HorizontalAlignment.Center
-                Case Else : TextAlign = HorizontalAlignment.Right
-            End Select
+            mAppearance.ApplyColors(Me)
+            TextAlign = mAppearance.TextAlign(HorizontalAlignment.Right)
         End Sub
 
         ' Rounds to the numeric type, keeps within MinValue/MaxValue and raises ValueChanged on a change.
@@ -468,8 +458,7 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Private Sub ApplyItemAppearance() Handles mItemAppearance.Changed
             For Each rb As RadioButton In mButtons
-                If Not mItemAppearance.BackColor.IsEmpty Then rb.BackColor = mItemAppearance.BackColor
-                If Not mItemAppearance.ForeColor.IsEmpty Then rb.ForeColor = mItemAppearance.ForeColor
+                mItemAppearance.ApplyColors(rb)
             Next
         End Sub
 

@@ -109,6 +109,22 @@ Namespace Infragistics.Win
             End Set
         End Property
 
+        ' Puts the colours that are set on a control.
+        Friend Sub ApplyColors(ByVal c As Control)
+            If Not mBackColor.IsEmpty Then c.BackColor = mBackColor
+            If Not mForeColor.IsEmpty Then c.ForeColor = mForeColor
+        End Sub
+
+        ' TextHAlign as a text box alignment; Default gives the editor's own.
+        Friend Function TextAlign(ByVal whenDefault As HorizontalAlignment) As HorizontalAlignment
+            Select Case mHAlign
+                Case HAlign.Left : Return HorizontalAlignment.Left
+                Case HAlign.Center : Return HorizontalAlignment.Center
+                Case HAlign.Right : Return HorizontalAlignment.Right
+                Case Else : Return whenDefault
+            End Select
+        End Function
+
         ' Fills a rectangle with BackColor, or a horizontal gradient to BackColor2 when asked for.
         Friend Sub FillBack(ByVal g As Graphics, ByVal r As Rectangle, ByVal fallback As Color)
             Dim c1 As Color = IIf(mBackColor.IsEmpty, fallback, mBackColor)
