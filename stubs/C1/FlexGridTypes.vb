@@ -329,16 +329,44 @@ Namespace C1.Win.C1FlexGrid
         Public Check As CheckEnum
     End Class
 
-    Public Class Row
+    ' What a row and a column share: the grid, Visible and the own style.
+    Public MustInherit Class RowCol
         Friend mGrid As C1FlexGrid
-        Friend mCells As New Dictionary(Of Column, CellData)
-        Private mHeight As Integer = -1
         Private mVisible As Boolean = True
-        Private mStyle As CellStyle
-        Public UserData As Object
+        Protected mStyle As CellStyle
 
         Friend Sub New(ByVal g As C1FlexGrid)
             mGrid = g
+        End Sub
+
+        Public Property Visible() As Boolean
+            Get
+                Return mVisible
+            End Get
+            Set(ByVal value As Boolean)
+                mVisible = value
+                mGrid.LayoutChanged()
+            End Set
+        End Property
+        Public Property Style() As CellStyle
+            Get
+                Return mStyle
+            End Get
+            Set(ByVal value As CellStyle)
+                mStyle = value
+                mGrid.Invalidate()
+            End Set
+        End Property
+    End Class
+
+    Public Class Row
+        Inherits RowCol
+        Friend mCells As New Dictionary(Of Column, CellData)
+        Private mHeight As Integer = -1
+        Public UserData As Object
+
+        Friend Sub New(ByVal g As C1FlexGrid)
+            MyBase.New(g)
         End Sub
 
         Friend Function Cell(ByVal c As Column, ByVal create As Boolean) As CellData
@@ -360,24 +388,6 @@ Namespace C1.Win.C1FlexGrid
                 mGrid.LayoutChanged()
             End Set
         End Property
-        Public Property Visible() As Boolean
-            Get
-                Return mVisible
-            End Get
-            Set(ByVal value As Boolean)
-                mVisible = value
-                mGrid.LayoutChanged()
-            End Set
-        End Property
-        Public Property Style() As CellStyle
-            Get
-                Return mStyle
-            End Get
-            Set(ByVal value As CellStyle)
-                mStyle = value
-                mGrid.Invalidate()
-            End Set
-        End Property
         ' Position in the unscrolled grid, from the top of row 0.
         Public ReadOnly Property Top() As Integer
             Get
@@ -396,16 +406,14 @@ Namespace C1.Win.C1FlexGrid
     End Class
 
     Public Class Column
-        Friend mGrid As C1FlexGrid
+        Inherits RowCol
         Friend mStyleFixed As CellStyle  ' alignment for the column's fixed cells (TextAlignFixed)
         Private mWidth As Integer = -1
-        Private mVisible As Boolean = True
-        Private mStyle As CellStyle
         Public Name As String = ""
         Public AllowSorting As Boolean = True
 
         Friend Sub New(ByVal g As C1FlexGrid)
-            mGrid = g
+            MyBase.New(g)
         End Sub
 
         ' -1 means Cols.DefaultSize.
@@ -416,24 +424,6 @@ Namespace C1.Win.C1FlexGrid
             Set(ByVal value As Integer)
                 mWidth = value
                 mGrid.LayoutChanged()
-            End Set
-        End Property
-        Public Property Visible() As Boolean
-            Get
-                Return mVisible
-            End Get
-            Set(ByVal value As Boolean)
-                mVisible = value
-                mGrid.LayoutChanged()
-            End Set
-        End Property
-        Public Property Style() As CellStyle
-            Get
-                Return mStyle
-            End Get
-            Set(ByVal value As CellStyle)
-                mStyle = value
-                mGrid.Invalidate()
             End Set
         End Property
         ' The style the column's cells show: its own or Normal.
