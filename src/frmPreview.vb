@@ -111,10 +111,10 @@ Public Class frmPreview
         End With
 
         ' 本页的行、列：固定行列在前，隐藏的不算
-        Dim rows As List(Of Integer) = Shown(0, Flex.Rows.Fixed - 1, AddressOf RowH)
-        rows.AddRange(Shown(pg(0), pg(1), AddressOf RowH))
-        Dim cols As List(Of Integer) = Shown(0, Flex.Cols.Fixed - 1, AddressOf ColW)
-        cols.AddRange(Shown(pg(2), pg(3), AddressOf ColW))
+        Dim rows As List(Of Integer) = ShownIndexes(0, Flex.Rows.Fixed - 1, AddressOf RowH)
+        rows.AddRange(ShownIndexes(pg(0), pg(1), AddressOf RowH))
+        Dim cols As List(Of Integer) = ShownIndexes(0, Flex.Cols.Fixed - 1, AddressOf ColW)
+        cols.AddRange(ShownIndexes(pg(2), pg(3), AddressOf ColW))
         Dim bw As Single = 0, bh As Single = 0
         For Each c As Integer In cols : bw += ColW(c) : Next
         For Each r As Integer In rows : bh += RowH(r) : Next
@@ -224,10 +224,10 @@ Public Class frmPreview
         Return lst
     End Function
 
-    Private Function Shown(ByVal iFrom As Integer, ByVal iTo As Integer, ByVal Size As Func(Of Integer, Single)) As List(Of Integer)
-        Shown = New List(Of Integer)
+    Private Function ShownIndexes(ByVal iFrom As Integer, ByVal iTo As Integer, ByVal Size As Func(Of Integer, Single)) As List(Of Integer)
+        ShownIndexes = New List(Of Integer)
         For i As Integer = iFrom To iTo
-            If Size(i) > 0 Then Shown.Add(i)
+            If Size(i) > 0 Then ShownIndexes.Add(i)
         Next
     End Function
 
