@@ -12,7 +12,8 @@ if ! xdpyinfo >/dev/null 2>&1; then
     export DISPLAY=:99
     if ! xdpyinfo >/dev/null 2>&1; then
         rm -f /tmp/.X99-lock /tmp/.X11-unix/X99
-        (Xvfb :99 -screen 0 1280x1024x24 >/tmp/xvfb-99.log 2>&1 &)
+        # From / and without resets, so that a deleted checkout or a client leaving does not break it.
+        (cd / && Xvfb :99 -screen 0 1280x1024x24 -noreset >/tmp/xvfb-99.log 2>&1 &)
         for i in $(seq 1 40); do xdpyinfo >/dev/null 2>&1 && break; sleep 0.5; done
         xdpyinfo >/dev/null 2>&1 || { echo "setup: Xvfb did not start"; cat /tmp/xvfb-99.log; false; }
     fi
