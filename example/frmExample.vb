@@ -59,7 +59,8 @@ Public Class frmExample
         mFormat.InitialColumns(cols, False)
         With mFormat.Report.PageSetup
             .InitialInsertSymbols()
-            .PageHeader = "[#T]" & vbLf & "[#CN]  制表人：[#R]  [#CD] [#CM]"
+            ' PageHeader holds the header editor's RTF (制表人：as \u escapes).
+            .PageHeader = "{\rtf1\ansi\deff0{\fonttbl{\f0 SimSun;}}\f0\fs18 [#T]\par [#CN]  \u21046?\u-30616?\u20154?\u-230?[#R]  [#CD] [#CM]\par}"
             .FlexFormat.FixedRows = 2
         End With
         mFormat.SetupFlex(mGrid)
