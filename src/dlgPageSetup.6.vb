@@ -57,8 +57,42 @@ Partial Public Class dlgPageSetup
 
     Private Sub rtfHeader_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rtfHeader.TextChanged
         ' PageHeader holds the RTF markup, not plain text, and is refreshed on every edit.
-        PageHeader = rtfHeader.Rtf
+        PageHeader = HeaderRtf()
     End Sub
+
+    ' The editor's RTF as PageHeader keeps it. Mono's RichTextBox.Rtf writes a character above U+00FF
+    ' as \' and its code in three or four hex digits (制 as \'5236), which no RTF reader takes back,
+    ' and writes no paragraph alignment. Such a character is written as \uN? here, and each
+    ' paragraph gets its \ql, \qc or \qr after the \pard or \par that opens it.
+    Private Function HeaderRtf() As String
+        Dim sRtf As String = rtfHeader.Rtf, sText As String = rtfHeader.Text
+        Dim lstCodes As New List(Of Integer)
+        For Each ch As Char In sText
+            If AscW(ch) > 255 AndAlso Not lstCodes.Contains(AscW(ch)) Then lstCodes.Add(AscW(ch))
+        Next
+        ' Larger codes first, so that \'523 does not take the start of \'5236.
+        lstCodes.Sort()
+        lstCodes.Reverse()
+        For Each n As Integer In lstCodes
+            sRtf = sRtf.Replace("\'" & Hex(n), "\u" & n & "?")
+        Next
+
+        ' Each paragraph's alignment is read at its first character; the selection is put back after.
+        Dim lstAligns As New List(Of String), iStart As Integer = rtfHeader.SelectionStart, iLength As Integer = rtfHeader.SelectionLength, i As Integer = 0
+        RemoveHandler rtfHeader.SelectionChanged, AddressOf rtfHeader_SelectionChanged
+        For Each sLine As String In sText.Split(ControlChars.Lf)
+            rtfHeader.Select(i, 0)
+            lstAligns.Add(New String() {"\ql ", "\qr ", "\qc "}(rtfHeader.SelectionAlignment))
+            i += sLine.Length + 1
+        Next
+        rtfHeader.Select(iStart, iLength)
+        AddHandler rtfHeader.SelectionChanged, AddressOf rtfHeader_SelectionChanged
+        Dim iPar As Integer = 0
+        Return Regex.Replace(sRtf, "(?<!\\)\\pard?(?![a-z])", Function(m As Match)
+                                                                 iPar += 1
+                                                                 Return m.Value & If(iPar <= lstAligns.Count, lstAligns(iPar - 1), "")
+                                                             End Function)
+    End Function
 
     Private Sub rtfHeader_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rtfHeader.VisibleChanged
         ' Mono drops the formatting of a header put in while the editor was hidden when the editor is
@@ -388,7 +422,7 @@ Partial Public Class dlgPageSetup
         ' FlexFormat and the public page fields are changed in place as each control changes;
         ' these handlers only report the choice to the caller. The header is read once more, since
         ' under Mono a change of font or style alone raises no TextChanged.
-        PageHeader = rtfHeader.Rtf
+        PageHeader = HeaderRtf()
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub

@@ -46,22 +46,24 @@ Public Class PageSetupTests
     Public Sub DoPageSetupOkKeepsTheChangesCancelDropsThem()
         Dim f As clsReportFormat = FormatStoreTests.NewFormat("页面", "")
         Dim ps As clsPageSetup = f.Report.PageSetup
-        Dim header As String = Nothing
         Dim ok As Boolean
         ' Each click that opens a dialog ends its step, as a user's click would.
         Using New Driver([Step]("dlgPageSetup", Sub(d As Form)
                                                     Ctl(d, "ueMarginLeft").Value = 15
                                                     Ctl(d, "utxtFooter").Text = "第[@@PageNo@@]页"
-                                                    ' The header gets text, then bold from the tool bar only.
+                                                    ' The header gets text, then bold, centre and right from the tool bar only.
                                                     Dim tabs As Object = Ctl(d, "Page1")
                                                     tabs.SelectedTab = tabs.Tabs(2)
                                                     GridTests.Pump()
                                                     Dim rtf As RichTextBox = Ctl(d, "rtfHeader")
-                                                    rtf.Text = "Sales"
+                                                    rtf.Text = "制表人：[#R] Q1" & vbLf & "[#CD]"
                                                     rtf.SelectAll()
                                                     Dim size As Control = Ctl(d, "ucmbFontSize")
                                                     GridTests.ClickAt(size.Parent, New Point(size.Right + 15, size.Top + 10))
-                                                    header = rtf.Rtf
+                                                    rtf.Select(0, 0)
+                                                    GridTests.ClickAt(size.Parent, New Point(size.Right + 15 + 4 * 24, size.Top + 10))
+                                                    rtf.Select(rtf.Text.IndexOf("[#CD]"), 0)
+                                                    GridTests.ClickAt(size.Parent, New Point(size.Right + 15 + 5 * 24, size.Top + 10))
                                                     Ctl(d, "btnFooterFont").PerformClick()
                                                 End Sub),
                          [Step]("Font", Sub(fd As Form)
@@ -94,8 +96,16 @@ Public Class PageSetupTests
         Assert.True(ok)
         Assert.Equal(59, ps.PageSettings.Margins.Left)
         Assert.Equal("第[@@PageNo@@]页", ps.PageFooter)
-        Assert.Contains("\b", header)
-        Assert.Equal(header, ps.PageHeader)
+        ' The kept header gives the editor's text, bold and each line's alignment back.
+        Using rtb As New RichTextBox
+            rtb.Rtf = ps.PageHeader
+            Assert.Equal("制表人：[#R] Q1" & vbLf & "[#CD]", rtb.Text.TrimEnd(ControlChars.Lf))
+            rtb.Select(0, 1)
+            Assert.True(rtb.SelectionFont.Bold)
+            Assert.Equal(HorizontalAlignment.Center, rtb.SelectionAlignment)
+            rtb.Select(rtb.Text.IndexOf("[#CD]"), 0)
+            Assert.Equal(HorizontalAlignment.Right, rtb.SelectionAlignment)
+        End Using
         Assert.True(ps.PageFooterFont.Bold)
         Assert.Equal(Color.Orange.ToArgb, f.Report.FlexFormat.FixedRowBackColor.ToArgb)
         Assert.Equal(113, f.Report.DispColumns.ItemByName("Qty").Width)
