@@ -235,9 +235,12 @@ Public Class frmPreview
         Return mArea.Height - mHeaderH - mFooterH
     End Function
 
+    ' 按绘制时的字体和宽度量出文字的高度：中文字形的行比字体本身的行高高
     Private Function TextHeight(ByVal s As String, ByVal fnt As Font) As Single
         If s = "" Then Return 0
-        Return (s.Split(ControlChars.Lf).Length * fnt.GetHeight(100)) + 8
+        Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp), f As New Font(fnt.FontFamily, fnt.SizeInPoints * 100 / 72, fnt.Style, GraphicsUnit.World)
+            Return g.MeasureString(s, f, CInt(mArea.Width)).Height + 8
+        End Using
     End Function
 #End Region
 
