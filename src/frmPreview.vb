@@ -149,7 +149,13 @@ Public Class frmPreview
         If Not back.IsEmpty Then Fill(g, back, rc)
         Dim txt As String = Flex.GetDataDisplay(r, c) & ""
         Dim rcText As RectangleF = RectangleF.Inflate(rc, -2 * mK, -1 * mK)
-        DrawText(g, txt, If(fnt, Flex.Font), If(fore.IsEmpty, Color.Black, fore), rcText, HAlign(st(0).TextAlign, txt), VAlign(st(0).TextAlign))
+        ' 网格画成复选框的格（布尔列或有勾选状态的格）在页上也画复选框，不画文字
+        Dim chk As CheckEnum = Flex.GetCellCheck(r, c)
+        If chk <> CheckEnum.None Then
+            DrawCheck(g, chk = CheckEnum.Checked, If(fore.IsEmpty, Color.Black, fore), rcText, HAlign(st(0).TextAlign, ""), VAlign(st(0).TextAlign))
+        Else
+            DrawText(g, txt, If(fnt, Flex.Font), If(fore.IsEmpty, Color.Black, fore), rcText, HAlign(st(0).TextAlign, txt), VAlign(st(0).TextAlign))
+        End If
         ' 网格线画在格内：右、下两边，首行补上边，首列补左边
         With st(0).Border
             If .Width <= 0 Then Exit Sub
@@ -168,6 +174,19 @@ Public Class frmPreview
     Private Sub Fill(ByVal g As Graphics, ByVal clr As Color, ByVal rc As RectangleF)
         Using br As New SolidBrush(clr)
             g.FillRectangle(br, rc.X * mU, rc.Y * mU, rc.Width * mU, rc.Height * mU)
+        End Using
+    End Sub
+
+    ' 边长 13 像素的方框，按对齐放在 rc 内；勾选时框内画勾
+    Private Sub DrawCheck(ByVal g As Graphics, ByVal bChecked As Boolean, ByVal clr As Color, ByVal rc As RectangleF, ByVal h As StringAlignment, ByVal v As StringAlignment)
+        Dim d As Single = 13 * mK
+        Dim x As Single = rc.X + (rc.Width - d) * h / 2, y As Single = rc.Y + (rc.Height - d) * v / 2
+        Using pen As New Pen(clr, mK * mU)
+            g.DrawRectangle(pen, x * mU, y * mU, d * mU, d * mU)
+            If Not bChecked Then Exit Sub
+            pen.Width = 2 * mK * mU
+            g.DrawLines(pen, New PointF() {New PointF((x + d * 0.2F) * mU, (y + d * 0.5F) * mU), New PointF((x + d * 0.42F) * mU, (y + d * 0.75F) * mU), _
+                                           New PointF((x + d * 0.8F) * mU, (y + d * 0.25F) * mU)})
         End Using
     End Sub
 

@@ -34,6 +34,7 @@ Public Class PrintTests
         For r As Integer = 1 To Rows
             vs.Rows(r)("Name") = "item" & r
             vs.Rows(r)("Qty") = r * 10
+            vs.Rows(r)("Done") = r Mod 2 = 0
         Next
         Return f
     End Function
@@ -47,6 +48,9 @@ Public Class PrintTests
         Assert.Contains("30", text)
         Assert.Contains("第1页 共1页", text)
         Assert.DoesNotContain("[", text)
+        ' The Boolean column prints as check boxes, not as words.
+        Assert.DoesNotContain("True", text)
+        Assert.DoesNotContain("False", text)
     End Sub
 
     <Fact>
