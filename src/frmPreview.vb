@@ -147,14 +147,15 @@ Public Class frmPreview
             If fnt Is Nothing Then fnt = s.Font
         Next
         If Not back.IsEmpty Then Fill(g, back, rc)
+        If fore.IsEmpty Then fore = Color.Black
         Dim txt As String = Flex.GetDataDisplay(r, c) & ""
         Dim rcText As RectangleF = RectangleF.Inflate(rc, -2 * mK, -1 * mK)
         ' 网格画成复选框的格（布尔列或有勾选状态的格）在页上也画复选框，不画文字
         Dim chk As CheckEnum = Flex.GetCellCheck(r, c)
         If chk <> CheckEnum.None Then
-            DrawCheck(g, chk = CheckEnum.Checked, If(fore.IsEmpty, Color.Black, fore), rcText, HAlign(st(0).TextAlign, ""), VAlign(st(0).TextAlign))
+            DrawCheck(g, chk = CheckEnum.Checked, fore, rcText, HAlign(st(0).TextAlign, ""), VAlign(st(0).TextAlign))
         Else
-            DrawText(g, txt, If(fnt, Flex.Font), If(fore.IsEmpty, Color.Black, fore), rcText, HAlign(st(0).TextAlign, txt), VAlign(st(0).TextAlign))
+            DrawText(g, txt, If(fnt, Flex.Font), fore, rcText, HAlign(st(0).TextAlign, txt), VAlign(st(0).TextAlign))
         End If
         ' 网格线画在格内：右、下两边，首行补上边，首列补左边
         With st(0).Border
@@ -192,14 +193,18 @@ Public Class frmPreview
 
     Private Sub DrawText(ByVal g As Graphics, ByVal s As String, ByVal fnt As Font, ByVal clr As Color, ByVal rc As RectangleF, ByVal h As StringAlignment, ByVal v As StringAlignment)
         If s = "" Then Exit Sub
-        ' 字体按绘图单位(World)给出大小，预览和打印（含 Mono）字号一致
-        Using sf As New StringFormat, br As New SolidBrush(clr), f As New Font(fnt.FontFamily, fnt.SizeInPoints * 100 / 72 * mU, fnt.Style, GraphicsUnit.World)
+        Using sf As New StringFormat, br As New SolidBrush(clr), f As Font = WorldFont(fnt, mU)
             sf.Alignment = h
             sf.LineAlignment = v
             sf.Trimming = StringTrimming.EllipsisCharacter
             g.DrawString(s, f, br, New RectangleF(rc.X * mU, rc.Y * mU, rc.Width * mU, rc.Height * mU), sf)
         End Using
     End Sub
+
+    ' 字体按绘图单位(World)给出大小（1/100 英寸乘 fScale），预览和打印（含 Mono）字号一致，量高也用它
+    Private Function WorldFont(ByVal fnt As Font, ByVal fScale As Single) As Font
+        Return New Font(fnt.FontFamily, fnt.SizeInPoints * 100 / 72 * fScale, fnt.Style, GraphicsUnit.World)
+    End Function
 
     ' TextAlignEnum 的名字 Left*/Center*/Right*/General* 与 *Top/*Center/*Bottom；General 时数字靠右
     Private Function HAlign(ByVal a As TextAlignEnum, ByVal txt As String) As StringAlignment
@@ -257,7 +262,7 @@ Public Class frmPreview
     ' 按绘制时的字体和宽度量出文字的高度：中文字形的行比字体本身的行高高
     Private Function TextHeight(ByVal s As String, ByVal fnt As Font) As Single
         If s = "" Then Return 0
-        Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp), f As New Font(fnt.FontFamily, fnt.SizeInPoints * 100 / 72, fnt.Style, GraphicsUnit.World)
+        Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp), f As Font = WorldFont(fnt, 1)
             Return g.MeasureString(s, f, CInt(mArea.Width)).Height + 8
         End Using
     End Function
