@@ -713,7 +713,7 @@ Partial Public Class dlgPageSetup
         Me.btnInsertSymbols.Name = "btnInsertSymbols"
         Me.btnInsertSymbols.Size = New System.Drawing.Size(56, 24)
         Me.btnInsertSymbols.TabIndex = 14
-        Me.btnInsertSymbols.Tag = "#P"
+        Me.btnInsertSymbols.Tag = "@@PageNo@@"
         Me.btnInsertSymbols.Text = "页号"
         '
         'pnlHeader

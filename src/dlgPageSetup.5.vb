@@ -640,6 +640,7 @@ Partial Public Class dlgPageSetup
         If c1cmdFontUnderLine.Pressed Then
             eStyle = eStyle Or FontStyle.Underline
         End If
+        ReselectHeader()
         ' SelectionFont is Nothing when the selection spans several fonts. The toggle state still
         ' changes, but no font is applied then.
         If rtfHeader.SelectionFont Is Nothing Then Exit Sub

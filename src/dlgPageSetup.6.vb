@@ -102,7 +102,18 @@ Partial Public Class dlgPageSetup
         rtfHeader.Rtf = PageHeader
     End Sub
 
+    ' Mono's RichTextBox misreads a caret or selection that the mouse made: SelectionFont then reads
+    ' another font, formats other text or throws in its Document.AlignCaret. Selecting the same range
+    ' again before SelectionFont is read and set avoids that; rtfHeader_SelectionChanged is kept out,
+    ' as it would reset the font controls before their new value is applied.
+    Private Sub ReselectHeader()
+        RemoveHandler rtfHeader.SelectionChanged, AddressOf rtfHeader_SelectionChanged
+        rtfHeader.Select(rtfHeader.SelectionStart, rtfHeader.SelectionLength)
+        AddHandler rtfHeader.SelectionChanged, AddressOf rtfHeader_SelectionChanged
+    End Sub
+
     Private Sub ucmbFont_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucmbFont.SelectionChanged
+        ReselectHeader()
         Dim f As Font = rtfHeader.SelectionFont
         ' Only the family changes; the size, style and unit of the selection are kept.
         rtfHeader.SelectionFont = New Font(ucmbFont.SelectedItem.DataValue, f.Size, f.Style, f.Unit)
@@ -113,6 +124,7 @@ Partial Public Class dlgPageSetup
         ' as a positive number, e.g. "10.5" gives 10.5 points.
         If CSng(Val(ucmbFontSize.Text)) <= 0 Then Exit Sub
         Dim f As Font
+        ReselectHeader()
         f = rtfHeader.SelectionFont
         rtfHeader.SelectionFont = New Font(f.FontFamily, CType(ucmbFontSize.Text, Single), f.Style, f.Unit)
     End Sub

@@ -46,20 +46,35 @@ Public Class PageSetupTests
     Public Sub DoPageSetupOkKeepsTheChangesCancelDropsThem()
         Dim f As clsReportFormat = FormatStoreTests.NewFormat("页面", "")
         Dim ps As clsPageSetup = f.Report.PageSetup
-        Dim ok As Boolean
+        ' The header as the editor keeps it: RTF, with characters above U+00FF as \u escapes.
+        ps.PageHeader = "{\rtf1\ansi\deff0{\fonttbl{\f0 SimSun;}}\f0\fs18 \u21046?\u-30616?\u20154?\u-230?[#R] Q1\par [#CD]\par}"
+        Dim ok As Boolean, errors As New List(Of Exception)
+        Dim onError As Threading.ThreadExceptionEventHandler = Sub(s, e) errors.Add(e.Exception)
+        AddHandler Application.ThreadException, onError
         ' Each click that opens a dialog ends its step, as a user's click would.
         Using New Driver([Step]("dlgPageSetup", Sub(d As Form)
                                                     Ctl(d, "ueMarginLeft").Value = 15
                                                     Ctl(d, "utxtFooter").Text = "第[@@PageNo@@]页"
-                                                    ' The header gets text, then bold, centre and right from the tool bar only.
+                                                    ' The header is edited with the mouse, the keys and the tool bar, as a user does.
                                                     Dim tabs As Object = Ctl(d, "Page1")
                                                     tabs.SelectedTab = tabs.Tabs(2)
                                                     GridTests.Pump()
                                                     Dim rtf As RichTextBox = Ctl(d, "rtfHeader")
-                                                    rtf.Text = "制表人：[#R] Q1" & vbLf & "[#CD]"
-                                                    rtf.SelectAll()
+                                                    ' Clicks at the end of line 2 for the 页号 button, then for the bold button and a key.
+                                                    Dim y1 As Integer = rtf.GetPositionFromCharIndex(0).Y + 5, y2 As Integer = rtf.GetPositionFromCharIndex(rtf.Text.IndexOf("[#CD]")).Y + 5
+                                                    GridTests.ClickAt(rtf, New Point(rtf.Width - 10, y2))
+                                                    GridTests.ClickAt(Ctl(d, "btnInsertSymbols"), New Point(20, 10))
+                                                    GridTests.ClickAt(rtf, New Point(rtf.Width - 10, y2))
                                                     Dim size As Control = Ctl(d, "ucmbFontSize")
                                                     GridTests.ClickAt(size.Parent, New Point(size.Right + 15, size.Top + 10))
+                                                    GridTests.XDo("type Z")
+                                                    ' The title selected with the mouse gets 16 pt from the size box's list; then a drag on line 2.
+                                                    Dim p1 As Point = rtf.PointToScreen(New Point(3, y1)), p2 As Point = rtf.PointToScreen(New Point(rtf.Width - 10, y1))
+                                                    GridTests.XDo("mousemove " & p1.X & " " & p1.Y & " mousedown 1 mousemove " & p2.X & " " & p2.Y & " mouseup 1")
+                                                    GridTests.ClickAt(size, New Point(size.Width - 8, 10))
+                                                    GridTests.XDo("key Down Down Down Down Down Down Return")
+                                                    p1 = rtf.PointToScreen(New Point(3, y2 + 6)) : p2 = rtf.PointToScreen(New Point(60, y2 + 6))
+                                                    GridTests.XDo("mousemove " & p1.X & " " & p1.Y & " mousedown 1 mousemove " & p2.X & " " & p2.Y & " mouseup 1")
                                                     rtf.Select(0, 0)
                                                     GridTests.ClickAt(size.Parent, New Point(size.Right + 15 + 4 * 24, size.Top + 10))
                                                     rtf.Select(rtf.Text.IndexOf("[#CD]"), 0)
@@ -93,16 +108,20 @@ Public Class PageSetupTests
                                                 End Sub))
             ok = f.DoPageSetup()
         End Using
+        RemoveHandler Application.ThreadException, onError
+        Assert.Empty(errors)
         Assert.True(ok)
         Assert.Equal(59, ps.PageSettings.Margins.Left)
         Assert.Equal("第[@@PageNo@@]页", ps.PageFooter)
-        ' The kept header gives the editor's text, bold and each line's alignment back.
+        ' The kept header gives the editor's text, size, bold and each line's alignment back.
         Using rtb As New RichTextBox
             rtb.Rtf = ps.PageHeader
-            Assert.Equal("制表人：[#R] Q1" & vbLf & "[#CD]", rtb.Text.TrimEnd(ControlChars.Lf))
+            Assert.Equal("制表人：[#R] Q1" & vbLf & "[#CD][@@PageNo@@]Z", rtb.Text.TrimEnd(ControlChars.Lf))
             rtb.Select(0, 1)
-            Assert.True(rtb.SelectionFont.Bold)
+            Assert.Equal(16, rtb.SelectionFont.Size)
             Assert.Equal(HorizontalAlignment.Center, rtb.SelectionAlignment)
+            rtb.Select(rtb.Text.IndexOf("Z"), 1)
+            Assert.True(rtb.SelectionFont.Bold)
             rtb.Select(rtb.Text.IndexOf("[#CD]"), 0)
             Assert.Equal(HorizontalAlignment.Right, rtb.SelectionAlignment)
         End Using
@@ -112,14 +131,14 @@ Public Class PageSetupTests
         Assert.Equal("4", ComFun.GetProKeyValue("ReportSetup", "PageSetup_SelectedTab"))
 
         ' Cancel keeps nothing; the dialog opens on the tab it was closed on and shows the header as kept.
-        Dim tab As Integer = -1, headerBold As Boolean
+        Dim tab As Integer = -1, headerSize As Single
         Using New Driver([Step]("dlgPageSetup", Sub(d As Form)
                                                     tab = Ctl(d, "Page1").SelectedTab.Index
                                                     Ctl(d, "Page1").SelectedTab = Ctl(d, "Page1").Tabs(2)
                                                     GridTests.Pump()
                                                     Dim rtf As RichTextBox = Ctl(d, "rtfHeader")
                                                     rtf.Select(1, 1)
-                                                    headerBold = rtf.SelectionFont.Bold
+                                                    headerSize = rtf.SelectionFont.Size
                                                     Ctl(d, "ueMarginLeft").Value = 30
                                                     Ctl(d, "utxtFooter").Text = "x"
                                                     Ctl(d, "ueFixedRowHeight").Value = 10
@@ -129,7 +148,7 @@ Public Class PageSetupTests
         End Using
         Assert.False(ok)
         Assert.Equal(4, tab)
-        Assert.True(headerBold)
+        Assert.Equal(16, headerSize)
         Assert.Equal(59, ps.PageSettings.Margins.Left)
         Assert.Equal("第[@@PageNo@@]页", ps.PageFooter)
         Assert.Equal(20, f.Report.FlexFormat.FixedRowHeight)

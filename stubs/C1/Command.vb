@@ -121,6 +121,8 @@ Namespace C1.Win.C1Command
 
         Public Sub New()
             SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
+            ' A click on a button leaves the keyboard focus with the control that had it.
+            SetStyle(ControlStyles.Selectable, False)
             CommandLinks.OnChange = AddressOf Arrange
         End Sub
 
