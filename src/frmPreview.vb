@@ -13,9 +13,13 @@ Public Class frmPreview
     Private mPages As New List(Of Integer())                ' 每页: 起始行, 结束行, 起始列, 结束列
     Private mPageNo As Integer
     Private mArea As RectangleF                             ' 页边距以内的区域
-    Private mHeader As String, mHeaderFont As Font, mHeaderColor As Color, mHeaderH As Single
-    Private mHeaderAlign As StringAlignment
+    Private mHeader As New List(Of clsHeaderRun), mHeaderH As Single
     Private mFooter As String, mFooterH As Single
+
+    ' 页眉的一段文字：所在行及该行的对齐，文字、字体和颜色
+    Private Class clsHeaderRun
+        Public Line As Integer, Align As StringAlignment, Text As String = "", Font As Font, Color As Color
+    End Class
 
     Public Sub New()
         MyBase.New()
@@ -36,18 +40,52 @@ Public Class frmPreview
             mArea = New RectangleF(.Left, .Top, w - .Left - .Right, h - .Top - .Bottom)
         End With
 
-        ' 页眉是 RTF（也可能是纯文本）：取其文字、首段对齐和字体
+        ' 页眉是 RTF（也可能是纯文本）：逐行取其对齐，行内按字体和颜色分段。Mono 的 RichTextBox 读 RTF 时，
+        ' 只有一个字符的一段（如 \u 写的每个汉字）在同一行再有文字时会并入前一段而丢了字体，所以字体表
+        ' 之后的字符控制字前都插一个 ChrW(1)，使每段至少两个字符；读出时略去
+        mHeader.Clear()
         Using rtb As New RichTextBox
-            If (PageSetup.PageHeader & "").StartsWith("{\rtf") Then rtb.Rtf = PageSetup.PageHeader Else rtb.Text = PageSetup.PageHeader & ""
-            rtb.Select(0, 0)
-            mHeader = Translate(rtb.Text.TrimEnd())
-            mHeaderAlign = New StringAlignment() {StringAlignment.Near, StringAlignment.Far, StringAlignment.Center}(rtb.SelectionAlignment)
-            mHeaderFont = If(rtb.SelectionFont, rtb.Font)
-            mHeaderColor = rtb.SelectionColor
-            If mHeaderColor.IsEmpty Then mHeaderColor = Color.Black
+            Dim sHeader As String = PageSetup.PageHeader & ""
+            If sHeader.StartsWith("{\rtf") Then
+                Dim m As Match = Regex.Match(sHeader, "\{\\fonttbl(\{[^{}]*\}|[^{}])*\}"), iBody As Integer = m.Index + m.Length
+                rtb.Rtf = sHeader.Substring(0, iBody) & Regex.Replace(sHeader.Substring(iBody), "(?<!\\)(?=\\(u-?\d|(b|i|ul|ulnone|plain|f\d+|fs\d+|cf\d+)(?![a-z])))", "\'01")
+            Else
+                rtb.Text = sHeader
+            End If
+            Dim s As String = rtb.Text, iLine As Integer = 0, eAlign As StringAlignment, run As clsHeaderRun = Nothing
+            For i As Integer = 0 To s.Length - 1
+                rtb.Select(i, 1)
+                If i = 0 OrElse s(i - 1) = ControlChars.Lf Then eAlign = New StringAlignment() {StringAlignment.Near, StringAlignment.Far, StringAlignment.Center}(rtb.SelectionAlignment)
+                If s(i) = ChrW(1) Then Continue For
+                Dim fnt As Font = If(rtb.SelectionFont, rtb.Font), clr As Color = rtb.SelectionColor
+                If clr.IsEmpty Then clr = Color.Black
+                If s(i) = ControlChars.Lf Then
+                    ' 空行也留一段（无字），行高由其换行符的字体定
+                    If run Is Nothing OrElse run.Line <> iLine Then
+                        run = New clsHeaderRun With {.Line = iLine, .Align = eAlign, .Font = fnt, .Color = clr}
+                        mHeader.Add(run)
+                    End If
+                    iLine += 1
+                ElseIf run Is Nothing OrElse run.Line <> iLine OrElse Not run.Font.Equals(fnt) OrElse run.Color <> clr Then
+                    run = New clsHeaderRun With {.Line = iLine, .Align = eAlign, .Font = fnt, .Color = clr, .Text = s(i)}
+                    mHeader.Add(run)
+                Else
+                    run.Text &= s(i)
+                End If
+            Next
         End Using
+        ' 末尾的空行不算
+        Do While mHeader.Count > 0 AndAlso mHeader(mHeader.Count - 1).Text.Trim = ""
+            mHeader.RemoveAt(mHeader.Count - 1)
+        Loop
+        For Each run As clsHeaderRun In mHeader
+            run.Text = Translate(run.Text)
+        Next
         mFooter = Translate(PageSetup.PageFooter & "")
-        mHeaderH = TextHeight(mHeader, mHeaderFont)
+        Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
+            mHeaderH = DrawHeader(g, 1, False)
+        End Using
+        If mHeaderH > 0 Then mHeaderH += 8
         mFooterH = TextHeight(mFooter, PageSetup.PageFooterFont)
 
         ' 分页：列按页宽分组（每组都重复固定列），行按页高分组（每页都重复固定行）
@@ -104,7 +142,7 @@ Public Class frmPreview
         mU = 1
         If Not mDoc.PrintController.IsPreview Then g.PageUnit = GraphicsUnit.Point : mU = 0.72F
         ' 页眉、页脚
-        DrawText(g, PageText(mHeader), mHeaderFont, mHeaderColor, New RectangleF(mArea.X, mArea.Y, mArea.Width, mHeaderH), mHeaderAlign, StringAlignment.Near)
+        DrawHeader(g, mU, True)
         With PageSetup
             DrawText(g, PageText(mFooter), .PageFooterFont, .PageFooterForeColor, New RectangleF(mArea.X, mArea.Bottom - mFooterH, mArea.Width, mFooterH), _
                      HAlign(.PageFooterAlign, ""), StringAlignment.Far)
@@ -171,6 +209,41 @@ Public Class frmPreview
             End If
         End With
     End Sub
+
+    ' 页眉逐行排在页边距以内：每行按其对齐，各段用其字体和颜色，同行各段底边对齐。
+    ' fScale 为 1/100 英寸到绘图单位的比例；bDraw 为 False 时只量，返回各行的总高（1/100 英寸）
+    Private Function DrawHeader(ByVal g As Graphics, ByVal fScale As Single, ByVal bDraw As Boolean) As Single
+        Dim y As Single = mArea.Y, i As Integer = 0
+        Using sf As StringFormat = CType(StringFormat.GenericTypographic.Clone, StringFormat)
+            sf.FormatFlags = sf.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
+            Do While i < mHeader.Count
+                Dim runs As New List(Of clsHeaderRun), sizes As New List(Of SizeF), w As Single = 0, h As Single = 0
+                Do
+                    runs.Add(mHeader(i))
+                    i += 1
+                Loop While i < mHeader.Count AndAlso mHeader(i).Line = runs(0).Line
+                For Each run As clsHeaderRun In runs
+                    Using f As Font = WorldFont(run.Font, fScale)
+                        Dim sz As SizeF = g.MeasureString(If(run.Text = "", " ", PageText(run.Text)), f, PointF.Empty, sf)
+                        sizes.Add(New SizeF(sz.Width / fScale, sz.Height / fScale))
+                    End Using
+                    w += sizes(sizes.Count - 1).Width
+                    h = Math.Max(h, sizes(sizes.Count - 1).Height)
+                Next
+                Dim x As Single = mArea.X + (mArea.Width - w) * runs(0).Align / 2
+                For k As Integer = 0 To runs.Count - 1
+                    If bDraw And runs(k).Text <> "" Then
+                        Using f As Font = WorldFont(runs(k).Font, fScale), br As New SolidBrush(runs(k).Color)
+                            g.DrawString(PageText(runs(k).Text), f, br, x * fScale, (y + h - sizes(k).Height) * fScale, sf)
+                        End Using
+                    End If
+                    x += sizes(k).Width
+                Next
+                y += h
+            Loop
+        End Using
+        Return y - mArea.Y
+    End Function
 
     Private Sub Fill(ByVal g As Graphics, ByVal clr As Color, ByVal rc As RectangleF)
         Using br As New SolidBrush(clr)

@@ -2,7 +2,14 @@
 ' printed PDF is read back with pdftotext.
 Public Class PrintTests
 
-    Private Shared Function PrintedText(ByVal f As clsReportFormat, ByVal vs As PSFlexGrid) As String
+    Private Shared Function Run(ByVal Tool As String, ByVal Args As String) As String
+        Dim p As Process = Process.Start(New ProcessStartInfo(Tool, Args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Run = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+    End Function
+
+    ' The file of the PDF that the print makes.
+    Private Shared Function PrintedPdf(ByVal f As clsReportFormat, ByVal vs As PSFlexGrid) As String
         Dim dir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim before As New List(Of String)
         If IO.Directory.Exists(dir) Then before.AddRange(IO.Directory.GetFiles(dir, "*.pdf"))
@@ -13,13 +20,14 @@ Public Class PrintTests
             For Each pdf As String In IO.Directory.GetFiles(dir, "*.pdf")
                 If before.Contains(pdf) Then Continue For
                 Threading.Thread.Sleep(1000)
-                Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                Dim text As String = p.StandardOutput.ReadToEnd()
-                p.WaitForExit()
-                Return text
+                Return pdf
             Next
         Next
         Throw New TimeoutException("no PDF was printed")
+    End Function
+
+    Private Shared Function PrintedText(ByVal f As clsReportFormat, ByVal vs As PSFlexGrid) As String
+        Return Run("pdftotext", "-layout """ & PrintedPdf(f, vs) & """ -")
     End Function
 
     Private Shared Function PrintableFormat(ByVal Rows As Integer, ByRef vs As PSFlexGrid) As clsReportFormat
@@ -42,7 +50,24 @@ Public Class PrintTests
     <Fact>
     Public Sub PrintsTheGridWithHeaderAndFooterOnOnePage()
         Dim vs As PSFlexGrid = Nothing
-        Dim text As String = PrintedText(PrintableFormat(3, vs), vs)
+        Dim f As clsReportFormat = PrintableFormat(3, vs)
+        ' Each header line in its own alignment, each run in its own font: a large centred title, a
+        ' bold word of one letter (which Mono's RTF reader puts into the run before it), a right-aligned line.
+        f.Report.PageSetup.PageHeader = "{\rtf1\ansi\deff0{\fonttbl{\f0 DejaVu Sans;}}\pard\qc\f0\fs40 [#T]\par\pard\ql\fs20 Grade \b A\b0  items\par\pard\qr Right end\par}"
+        Dim pdf As String = PrintedPdf(f, vs)
+        Dim words As New Dictionary(Of String, Single())
+        For Each m As Match In Regex.Matches(Run("pdftotext", "-bbox """ & pdf & """ -"), _
+                "xMin=""([\d.]+)"" yMin=""([\d.]+)"" xMax=""([\d.]+)"" yMax=""([\d.]+)"">([^<]*)<")
+            words(m.Groups(5).Value) = New Single() {m.Groups(1).Value, m.Groups(2).Value, m.Groups(3).Value, m.Groups(4).Value}
+        Next
+        ' Places in points; the page's margins in 1/100 inch.
+        Dim ps As Printing.PageSettings = f.Report.PageSetup.PageSettings, title As Single() = words("月度报表")
+        Dim left As Single = ps.Margins.Left * 0.72F, right As Single = (ps.PaperSize.Width - ps.Margins.Right) * 0.72F
+        Assert.InRange((title(0) + title(2)) / 2 - (left + right) / 2, -3, 3)
+        Assert.True(title(3) - title(1) > (words("Grade")(3) - words("Grade")(1)) * 1.5)
+        Assert.InRange(words("end")(2) - right, -3, 1)
+        Assert.Contains("Bold", Run("pdffonts", """" & pdf & """"))
+        Dim text As String = Run("pdftotext", "-layout """ & pdf & """ -")
         Assert.Contains("月度报表", text)
         Assert.Contains("item3", text)
         Assert.Contains("30", text)
@@ -61,6 +86,8 @@ Public Class PrintTests
         For i As Integer = 0 To pages.Length - 1
             Assert.Contains("第" & (i + 1) & "页 共" & pages.Length & "页", pages(i))
             Assert.Contains("名称", pages(i))
+            ' The plain-text header, on every page.
+            Assert.Contains("月度报表", pages(i))
         Next
         Assert.Contains("item120", pages(pages.Length - 1))
     End Sub
