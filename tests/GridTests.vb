@@ -20,6 +20,13 @@ Public Class GridTests
         XDo("mousemove " & p.X & " " & p.Y & " click " & If(count > 1, "--repeat " & count & " --delay 80 ", "") & "1")
     End Sub
 
+    ' Drags with the left button from one point of a control's client area to another.
+    Friend Shared Sub DragAt(ByVal c As Control, ByVal pFrom As Point, ByVal pTo As Point)
+        pFrom = c.PointToScreen(pFrom)
+        pTo = c.PointToScreen(pTo)
+        XDo("mousemove " & pFrom.X & " " & pFrom.Y & " mousedown 1 mousemove " & pTo.X & " " & pTo.Y & " mouseup 1")
+    End Sub
+
     Private mForm As Form
     Private mGrid As PSFlexGrid
     Private mAfter As New List(Of PSEditEventArgs)
