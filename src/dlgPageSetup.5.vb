@@ -68,7 +68,7 @@ Partial Public Class dlgPageSetup
         uchkAlignVCenter.Checked = AlignVCenter
 
         '---- Page Header and Footer ----
-        rtfHeader.Rtf = PageHeader
+        LoadHeader()
 
         utxtFooter.Text = PageFooter
         utxtFooter.ForeColor = PageFooterForeColor

@@ -99,7 +99,28 @@ Partial Public Class dlgPageSetup
         ' first shown, so the header is put back once then.
         If Not rtfHeader.Visible Then Exit Sub
         RemoveHandler rtfHeader.VisibleChanged, AddressOf rtfHeader_VisibleChanged
-        rtfHeader.Rtf = PageHeader
+        LoadHeader()
+    End Sub
+
+    ' Puts PageHeader into the editor. RTF is read as frmPreview.MarkHeaderRtf marks it, so that Mono
+    ' keeps the font of each run, and the ChrW(1) marks are then taken out of the editor, last to first.
+    ' rtfHeader_TextChanged is kept out meanwhile: PageHeader stays as it is, and reading the editor
+    ' while a mark is taken out gives it an empty line more.
+    Private Sub LoadHeader()
+        If Not (PageHeader & "").StartsWith("{\rtf") Then
+            rtfHeader.Rtf = PageHeader
+            Exit Sub
+        End If
+        RemoveHandler rtfHeader.TextChanged, AddressOf rtfHeader_TextChanged
+        rtfHeader.Rtf = frmPreview.MarkHeaderRtf(PageHeader)
+        Dim s As String = rtfHeader.Text
+        For i As Integer = s.Length - 1 To 0 Step -1
+            If s(i) = ChrW(1) Then
+                rtfHeader.Select(i, 1)
+                rtfHeader.SelectedText = ""
+            End If
+        Next
+        AddHandler rtfHeader.TextChanged, AddressOf rtfHeader_TextChanged
     End Sub
 
     ' Mono's RichTextBox misreads a caret or selection that the mouse made: SelectionFont then reads

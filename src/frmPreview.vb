@@ -40,15 +40,12 @@ Public Class frmPreview
             mArea = New RectangleF(.Left, .Top, w - .Left - .Right, h - .Top - .Bottom)
         End With
 
-        ' 页眉是 RTF（也可能是纯文本）：逐行取其对齐，行内按字体和颜色分段。Mono 的 RichTextBox 读 RTF 时，
-        ' 只有一个字符的一段（如 \u 写的每个汉字）在同一行再有文字时会并入前一段而丢了字体，所以字体表
-        ' 之后的字符控制字前都插一个 ChrW(1)，使每段至少两个字符；读出时略去
+        ' 页眉是 RTF（也可能是纯文本）：逐行取其对齐，行内按字体和颜色分段；MarkHeaderRtf 插入的 ChrW(1) 读出时略去
         mHeader.Clear()
         Using rtb As New RichTextBox
             Dim sHeader As String = PageSetup.PageHeader & ""
             If sHeader.StartsWith("{\rtf") Then
-                Dim m As Match = Regex.Match(sHeader, "\{\\fonttbl(\{[^{}]*\}|[^{}])*\}"), iBody As Integer = m.Index + m.Length
-                rtb.Rtf = sHeader.Substring(0, iBody) & Regex.Replace(sHeader.Substring(iBody), "(?<!\\)(?=\\(u-?\d|(b|i|ul|ulnone|plain|f\d+|fs\d+|cf\d+)(?![a-z])))", "\'01")
+                rtb.Rtf = MarkHeaderRtf(sHeader)
             Else
                 rtb.Text = sHeader
             End If
@@ -104,6 +101,13 @@ Public Class frmPreview
         PageSetup.SetupPreview(vpPreview)
         vpPreview.Document = mDoc
     End Sub
+
+    ' Mono 的 RichTextBox 读 RTF 时，只有一个字符的一段（如 \u 写的每个汉字）在同一行再有文字时会并入
+    ' 前一段而丢了字体，所以字体表之后的字符控制字前都插一个 ChrW(1)，使每段至少两个字符；读出后要略去
+    Friend Shared Function MarkHeaderRtf(ByVal sHeader As String) As String
+        Dim m As Match = Regex.Match(sHeader, "\{\\fonttbl(\{[^{}]*\}|[^{}])*\}"), iBody As Integer = m.Index + m.Length
+        Return sHeader.Substring(0, iBody) & Regex.Replace(sHeader.Substring(iBody), "(?<!\\)(?=\\(u-?\d|(b|i|ul|ulnone|plain|f\d+|fs\d+|cf\d+)(?![a-z])))", "\'01")
+    End Function
 
     ' 打印；bChoose 时先让用户选择打印机，取消则不打印
     Public Sub DoPrint(ByVal bChoose As Boolean)

@@ -150,6 +150,25 @@ Public Class PageSetupTests
         Assert.Equal(59, ps.PageSettings.Margins.Left)
         Assert.Equal("第[@@PageNo@@]页", ps.PageFooter)
         Assert.Equal(20, f.Report.FlexFormat.FixedRowHeight)
+
+        ' A bold Chinese word between plain text reads bold in the editor, and the text after it plain,
+        ' when the dialog opens, and again after OK.
+        ps.PageHeader = "{\rtf1\ansi\deff0{\fonttbl{\f0 SimSun;}}\f0\fs18 Title\par A \b \u21046?\u-30616?\u20154?\b0  B\par}"
+        Dim bolds As New List(Of Boolean)
+        Dim readBold As Action(Of Form) = Sub(d As Form)
+                                              Dim rtf As RichTextBox = Ctl(d, "rtfHeader")
+                                              rtf.Select(rtf.Text.IndexOf("制"), 3)
+                                              bolds.Add(rtf.SelectionFont.Bold)
+                                              rtf.Select(rtf.Text.IndexOf("B"), 1)
+                                              bolds.Add(rtf.SelectionFont.Bold)
+                                              Ctl(d, "btnOK").PerformClick()
+                                          End Sub
+        For i As Integer = 1 To 2
+            Using New Driver([Step]("dlgPageSetup", readBold))
+                f.DoPageSetup()
+            End Using
+        Next
+        Assert.Equal({True, False, True, False}, bolds)
     End Sub
 
     <Fact>
