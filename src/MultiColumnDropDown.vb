@@ -66,6 +66,7 @@ Partial Friend Class MultiColumnDropDown
         ' 逐行向下拉列表中添加数据
         For J = arr.GetLowerBound(0) To arr.GetUpperBound(0)
             s = arr(J)
+            itemdata = ""
             ' 获取隐藏数据
             If s.StartsWith("#") Then
                 ' InStr is 1-based: for "#3;等于" it returns 3, so itemdata becomes "3" and s
@@ -85,8 +86,7 @@ Partial Friend Class MultiColumnDropDown
             If item.Length > _flex.Cols.Count Then _flex.Cols.Count = item.Length
             ' 添加数据 
             _flex.AddItem(item)
-            ' The hidden code rides on the row. An entry without "#" keeps the previous entry's
-            ' code.
+            ' The hidden code rides on the row. An entry without "#" has none.
             _flex.Rows(_flex.Rows.Count - 1).UserData = itemdata
         Next
         ' Rows are made fixed only after loading, so the first element is the header and data rows
@@ -95,9 +95,10 @@ Partial Friend Class MultiColumnDropDown
         _flex.Row = -1
         ' 将当前单元格的值选上
         s = grid.GetDataDisplay(row, col)
-        For I = 1 To _flex.Rows.Count - 1 And _flex.Row < 0
+        For I = 1 To _flex.Rows.Count - 1
             If _flex.GetDataDisplay(I, 0) = s Then
                 _flex.Row = I
+                Exit For
             End If
         Next
         ''''''''''
@@ -147,10 +148,7 @@ Partial Friend Class MultiColumnDropDown
                 If _flex.Row < 0 And _flex.Rows.Count > 1 Then
                     _flex.Row = 0
                 End If
-            Case Keys.Tab
-            Case Keys.Enter
-            Case Keys.Left
-            Case Keys.Right
+            Case Keys.Tab, Keys.Enter, Keys.Left, Keys.Right
                 e.Handled = True
                 Accept()
             Case Keys.Escape
@@ -184,6 +182,8 @@ Partial Friend Class MultiColumnDropDown
 
             ev.Cancel = False
             RaiseEvent PSAfterEdit(Me, ev)
+            ' Cleared as Escape does, so the Deactivate that Close fires accepts nothing again.
+            _flex.Row = -1
         End If
         Me.Close()
     End Sub

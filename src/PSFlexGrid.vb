@@ -82,10 +82,11 @@ Partial Public Class PSFlexGrid
         RaiseEvent PSBeforeEdit(Me, et)
 
         ' An empty list, "..." or "|..." means a plain ellipsis button with no drop-down, so
-        ' mComboList is cleared and a later button click opens nothing.
+        ' mComboList and the colour flag are cleared and a later button click opens nothing.
         If et.Cancel Or IsEmptyStr(Me.ComboList) Or Me.ComboList = "..." Or Me.ComboList = "|..." Then
             e.Cancel = et.Cancel
             mComboList = ""
+            mEditingColor = False
         Else
 
             mEditCol = et.Col
@@ -180,7 +181,7 @@ Partial Public Class PSFlexGrid
             ' The rightmost visible column is stretched so the editor fills the grid up to its
             ' right edge.
             If iCol = Me.RightCol Then
-                .Width = Me.Width - Me.Cols(iCol).Left
+                .Width = Me.Width - .Left
             Else
                 .Width = IIf(Me.Cols.Item(iCol).Width = -1, Me.Cols.DefaultSize, Me.Cols.Item(iCol).Width)
             End If
@@ -273,6 +274,7 @@ Partial Public Class PSFlexGrid
 
             End With
         Catch ex As Exception
+            ComFun.AlertError(ex)
         End Try
     End Sub
 
@@ -293,6 +295,7 @@ Partial Public Class PSFlexGrid
             End With
 
         Catch ex As Exception
+            ComFun.AlertError(ex)
         End Try
     End Sub
 End Class

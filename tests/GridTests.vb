@@ -65,7 +65,7 @@ Public Class GridTests
 
     <Fact>
     Public Sub PickListOpensAsDropDownAndEscapeClosesIt()
-        ShowGrid("head|#3;等于|#4;大于")
+        ShowGrid("head|#3;等于|#4;大于|其他")
         Try
             ClickAt(mGrid, CellCenter(1, 1), 2)
             Dim rc As Rectangle = mGrid.GetCellRect(1, 1, True)
@@ -85,7 +85,55 @@ Public Class GridTests
             Assert.Equal(1, mAfter(0).SelectedIndex)
             Assert.Equal("4", mAfter(0).ItemData)
             Assert.Equal("大于", CStr(mAfter(0).Value))
+
+            ' Enter takes the row chosen with the keys; an entry without "#" has no code.
+            ClickAt(mGrid, New Point(rc.Right - 5, rc.Y + rc.Height \ 2))
+            XDo("key Down Down Down Return")
+            Assert.Equal(2, mAfter.Count)
+            Assert.Equal("其他", CStr(mAfter(1).Value))
+            Assert.Equal("", mAfter(1).ItemData)
         Finally
+            mForm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ColorPickerCoversTheScrolledColorCellAndNoOtherCell()
+        ShowGrid("")
+        ' Column 6 is a colour cell, column 5 a plain "..." cell; a colour dialog that opens is counted and closed.
+        AddHandler mGrid.PSBeforeEdit, Sub(s As Object, e As PSEditEventArgs) If e.Col >= 5 Then mGrid.ComboList = If(e.Col = 6, "...Color", "...")
+        Dim dialogs As Integer
+        Dim closer As New Timer With {.Interval = 100}
+        AddHandler closer.Tick, Sub()
+                                    Dim d As Form = Application.OpenForms.OfType(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Text = "Color")
+                                    If d IsNot Nothing Then dialogs += 1 : d.Close()
+                                End Sub
+        closer.Start()
+        Try
+            mGrid.Cols.Count = 8
+            For c As Integer = 0 To 7
+                mGrid.Cols(c).Width = 100
+            Next
+            ' Scrolled to the right, the picker over the rightmost column reaches the grid's right edge.
+            mGrid.Row = 1
+            mGrid.Col = 6
+            Assert.True(mGrid.ScrollPosition.X < 0)
+            Assert.Equal(6, mGrid.RightCol)
+            ClickAt(mGrid, CellCenter(1, 6))
+            XDo("key Return")
+            Dim picker As Control = mGrid.Controls.OfType(Of Infragistics.Win.UltraWinEditors.UltraColorPicker).Single
+            Assert.True(picker.Visible)
+            Assert.Equal(mGrid.Width, picker.Right)
+
+            ' The button of the plain cell edited next opens nothing.
+            ClickAt(mGrid, CellCenter(1, 5))
+            XDo("key Return")
+            Dim rc As Rectangle = mGrid.GetCellRect(1, 5, True)
+            ClickAt(mGrid, New Point(rc.Right - 5, rc.Y + rc.Height \ 2))
+            Assert.False(picker.Visible)
+            Assert.Equal(0, dialogs)
+        Finally
+            closer.Dispose()
             mForm.Close()
         End Try
     End Sub
