@@ -262,6 +262,8 @@ Public Class clsPageSetup
             enumKind = CType(System.Enum.Parse(GetType(Printing.PaperKind), .GetAttribute("PageSettings_PaperSize_Kind")), Printing.PaperKind)
             strPaperName = .GetAttribute("PageSettings_PaperSize_PaperName")
             If enumKind = Printing.PaperKind.Custom Then
+                ' Only a custom paper size takes a name and size.
+                PageSettings.PaperSize = New Printing.PaperSize
                 PageSettings.PaperSize.PaperName = strPaperName
                 PageSettings.PaperSize.Height = CType(.GetAttribute("PageSettings_PaperSize_Height"), Integer)
                 PageSettings.PaperSize.Width = CType(.GetAttribute("PageSettings_PaperSize_Width"), Integer)
@@ -316,6 +318,7 @@ Public Class clsPageSetup
             FlexFormat.XmlDeSerialize(xmlChild.InnerXml)
         End With
         doc = Nothing
+        XmlDeSerialize = True
     End Function
     Public Sub New(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
         Me.New()
@@ -330,6 +333,8 @@ Public Class clsPageSetup
             enumKind = CType(.GetValue("PageSettings_PaperSize_Kind", 0.GetType), Printing.PaperKind)
             strPaperName = CType(.GetValue("PageSettings_PaperSize_PaperName", PageSettings.PaperSize.PaperName.GetType), String)
             If enumKind = Printing.PaperKind.Custom Then
+                ' Only a custom paper size takes a name and size.
+                PageSettings.PaperSize = New Printing.PaperSize
                 PageSettings.PaperSize.PaperName = strPaperName
                 PageSettings.PaperSize.Height = CType(.GetValue("PageSettings_PaperSize_Height", PageSettings.PaperSize.Height.GetType), Integer)
                 PageSettings.PaperSize.Width = CType(.GetValue("PageSettings_PaperSize_Width", PageSettings.PaperSize.Width.GetType), Integer)

@@ -184,7 +184,8 @@ Imports ComFun
                     For Each col2 In Cols
                         col1 = DispColumns.ItemByName(col2.ColName)
                         If col1 Is Nothing Then
-                            bCols.RemoveByEntry(col2.EntryNo)
+                            ' By its current number: each removal renumbers the entries after it.
+                            bCols.RemoveByEntry(bCols.ItemByName(col2.ColName).EntryNo)
                         End If
                     Next
                     ' for entryNo not valid
@@ -275,7 +276,8 @@ Imports ComFun
             For i = 1 To .Count
                 cCondition = .ItemByEntry(i)
                 cColumn = cColumns.ItemByName(cCondition.ColName)
-                strFilterOne = cColumn.ColName
+                ' A condition whose column is no filter column is left out.
+                strFilterOne = If(cColumn Is Nothing, "", cColumn.ColName)
                 If strFilterOne <> "" Then
                     ' This relies on the value comparers being numbered at or below EC_LessEqual in
                     ' Enum_Comparer. Everything after it (Like, BeginWith, null and zero tests)
@@ -373,13 +375,13 @@ Imports ComFun
                                 If cColumn.DataType = Enum_ColDataType.CDT_Text Or cColumn.DataType = Enum_ColDataType.CDT_List Then
                                     ' On Text and List columns an empty string also counts as no
                                     ' value.
-                                    strFilterOne = "(" & strFilterOne & " Is Null) Or " & strFilterOne & "= ''"
+                                    strFilterOne = "(" & strFilterOne & " Is Null Or " & strFilterOne & "= '')"
                                 Else
                                     strFilterOne &= " Is Null"
                                 End If
                             Case Enum_Comparer.EC_NotEmpty
                                 If cColumn.DataType = Enum_ColDataType.CDT_Text Or cColumn.DataType = Enum_ColDataType.CDT_List Then
-                                    strFilterOne = "Not " & strFilterOne & " Is Null Or " & strFilterOne & "= ''"
+                                    strFilterOne = "(Not " & strFilterOne & " Is Null And " & strFilterOne & "<> '')"
                                 Else
                                     strFilterOne = "Not " & strFilterOne & " Is Null"
                                 End If

@@ -82,18 +82,35 @@ Public Class ReportTests
         ' A condition on a column that is no filter column is dropped.
         Assert.Equal(1, r.FilterConditions.Count)
         Assert.Equal("Qty", CType(r.FilterConditions.ItemByEntry(1), clsCondition).ColName)
+
+        ' Two saved columns no longer offered: the columns after them keep their saved order.
+        Dim fewer As New clsColumns
+        For Each col As clsColumn In SampleColumns()
+            If col.ColName <> "Price" And col.ColName <> "Day" Then fewer.Add(col)
+        Next
+        r.InitialColumns(fewer, True)
+        Assert.Equal(3, r.DispColumns.ItemByName("Done").EntryNo)
     End Sub
 
     <Fact>
     Public Sub FilterStringJoinsAndOrGroups()
         Dim r As New clsReport
         r.InitialColumns(SampleColumns(), False)
+        ' A condition on a column that is no filter column is left out.
+        AddCondition(r, Condition("Memo", Enum_Comparer.EC_Equal, "x"))
         AddCondition(r, Condition("Name", Enum_Comparer.EC_Include, "ab"))
         AddCondition(r, Condition("Qty", Enum_Comparer.EC_Great, 5, Enum_OrAnd.OA_Or))
         AddCondition(r, Condition("Day", Enum_Comparer.EC_Equal, #3/1/2024#))
         AddCondition(r, Condition("Done", Enum_Comparer.EC_Equal, True))
         Assert.Equal(" ( Name Like '%ab%' And Qty > 5 Or ((Day >= '2024-03-01' And Day < '2024-03-02') And Done = 1)  ) ", r.FilterString())
         Assert.Equal("3 9", Matches(r))
+
+        ' An empty test on text keeps its Or inside its brackets when And follows.
+        r = New clsReport
+        r.InitialColumns(SampleColumns(), False)
+        AddCondition(r, Condition("Name", Enum_Comparer.EC_Empty, Nothing))
+        AddCondition(r, Condition("Done", Enum_Comparer.EC_False, Nothing))
+        Assert.Equal("", Matches(r))
     End Sub
 
     <Fact>
@@ -112,6 +129,7 @@ Public Class ReportTests
             {"Name", Enum_Comparer.EC_Like, "ab", "3"}, _
             {"Name", Enum_Comparer.EC_NotLike, "ab", "7 9"}, _
             {"Name", Enum_Comparer.EC_Empty, Nothing, "1"}, _
+            {"Kind", Enum_Comparer.EC_NotEmpty, Nothing, "3 7 9"}, _
             {"Name", Enum_Comparer.EC_Equal, "", "1"}, _
             {"Kind", Enum_Comparer.EC_Equal, "A", "3 7"}, _
             {"Done", Enum_Comparer.EC_False, Nothing, "7 9"}, _
@@ -182,9 +200,14 @@ Public Class ReportTests
         r.PageSetup.PageFooter = "第[@@PageNo@@]页"
         r.PageSetup.PageSettings.Margins.Left = 55
         r.PageSetup.PageSettings.Landscape = True
+        r.PageSetup.PageSettings.PaperSize = New Printing.PaperSize("Mine", 500, 700)
         r.PageSetup.InitialInsertSymbols()
 
+        ' Read back into a report on a standard paper size, as a new report starts.
         Dim back As New clsReport
+        With back.PageSetup.PageSettings
+            .PaperSize = .PrinterSettings.PaperSizes.Cast(Of Printing.PaperSize).First(Function(p) p.Kind <> Printing.PaperKind.Custom)
+        End With
         Assert.True(back.XmlDeSerialize(r.XmlSerialize()))
         Assert.Equal(7, back.DispColumns.Count)
         Assert.Equal(6, back.FilterColumns.Count)
@@ -206,6 +229,7 @@ Public Class ReportTests
         Assert.Equal("第[@@PageNo@@]页", back.PageSetup.PageFooter)
         Assert.Equal(55, back.PageSetup.PageSettings.Margins.Left)
         Assert.True(back.PageSetup.PageSettings.Landscape)
+        Assert.Equal("Mine500", back.PageSetup.PageSettings.PaperSize.PaperName & back.PageSetup.PageSettings.PaperSize.Width)
         Assert.Equal(7, back.InsertSymbols.Count)
         ' Text that is no report gives False.
         Assert.False(New clsReport().XmlDeSerialize("no xml"))
