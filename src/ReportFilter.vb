@@ -228,7 +228,7 @@ Public Class ReportFilter
                             objCondition.Value = CStr(.Item(e.Row, e.Col))
                         Case Enum_ColDataType.CDT_ListNo
                             .Item(e.Row, e.Col) = e.Value
-                            objCondition.Value = CInt(e.ItemData)
+                            If e.SelectedIndex >= 0 Then objCondition.Value = CInt(e.ItemData)
                         Case Enum_ColDataType.CDT_Text
                             objCondition.Value = CStr(.Item(e.Row, e.Col))
                     End Select
@@ -261,8 +261,8 @@ Public Class ReportFilter
                     e.Value = .GetData(e.Row, e.Col)
                     objColumn = FilterColumns.ItemByName(objCondition.ColName)
                     If objColumn Is Nothing Then Exit Sub
-                    ' Only list-less columns preselect the stored value through ItemData.
-                    If IsEmptyStr(objColumn.List) Then e.ItemData = CStr(objCondition.Value)
+                    ' Columns with a list preselect the stored value through ItemData.
+                    If Not IsEmptyStr(objColumn.List) Then e.ItemData = CStr(objCondition.Value)
                 Case Enum_Col.colOrAnd
                     .ComboList = OrAndListString
                     e.ItemData = CStr(objCondition.OrAnd)

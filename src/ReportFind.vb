@@ -70,8 +70,9 @@ Public Class ReportFind
         If FindString Is Nothing Then
             Exit Sub
         End If
-        ' Shared by both checkboxes, so both flags are copied every time.
-        FindString.IsCaseSensitive = chkIsCaseSensitive.Checked
-        FindString.IsFullMatch = chkIsFullMatch.Checked
+        ' Shared by both checkboxes; each copies only its own flag, so Display setting one does not
+        ' overwrite the other before it is shown.
+        If sender Is chkIsCaseSensitive Then FindString.IsCaseSensitive = chkIsCaseSensitive.Checked
+        If sender Is chkIsFullMatch Then FindString.IsFullMatch = chkIsFullMatch.Checked
     End Sub
 End Class

@@ -264,6 +264,8 @@ Public Class PanelTests
         Dim item As New clsSortItem With {.ColName = "Qty", .SortType = Enum_SortType.EST_Desc, .EntryNo = 1}
         other.SortItems.Add(item)
         other.FindString.FindString = "abc"
+        other.FindString.IsCaseSensitive = True
+        other.FindString.IsFullMatch = True
         other.PageSetup.PageFooter = "页脚"
         Using frm As Form = NewHost(rf)
             rf.Report.CopyFromOtherReport(other, frm)
@@ -275,6 +277,9 @@ Public Class PanelTests
             Assert.Equal(New Object() {2, "数量", 5}, New Object() {vs.Rows.Count, vs(1, 1), vs(1, 3)})
             Assert.Equal("数量", CType(Tool(frm, "MainView", "Sort").Control.Controls("vs"), PSFlexGrid)(1, 1))
             Assert.Equal("abc", Tool(frm, "MainView", "Find").Control.Controls("txtFindString").Text)
+            ' Both find flags reach the panel, neither overwritten while the other is shown.
+            Assert.True(rf.FindString.IsCaseSensitive And rf.FindString.IsFullMatch)
+            Assert.True(CType(Tool(frm, "MainView", "Find").Control.Controls("chkIsFullMatch"), CheckBox).Checked)
         End Using
     End Sub
 End Class
