@@ -136,6 +136,8 @@ Partial Public Class dlgPageSetup
     Private Sub ucmbFont_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucmbFont.SelectionChanged
         ReselectHeader()
         Dim f As Font = rtfHeader.SelectionFont
+        ' As in SetSelectionFont, no font is applied to a selection that spans several fonts.
+        If f Is Nothing Then Exit Sub
         ' Only the family changes; the size, style and unit of the selection are kept.
         rtfHeader.SelectionFont = New Font(ucmbFont.SelectedItem.DataValue, f.Size, f.Style, f.Unit)
     End Sub
@@ -147,6 +149,7 @@ Partial Public Class dlgPageSetup
         Dim f As Font
         ReselectHeader()
         f = rtfHeader.SelectionFont
+        If f Is Nothing Then Exit Sub
         rtfHeader.SelectionFont = New Font(f.FontFamily, CType(ucmbFontSize.Text, Single), f.Style, f.Unit)
     End Sub
 #End Region
@@ -198,6 +201,7 @@ Partial Public Class dlgPageSetup
 
         ' The dialog gets its own copy of the font rather than the label's instance.
         dlg.Font = CType(lblBodySample.Font.Clone, Drawing.Font)
+        dlg.Color = lblBodySample.ForeColor
         dlg.ShowEffects = True
         dlg.FontMustExist = True
         dlg.ShowColor = True

@@ -46,6 +46,7 @@ Public Class PageSetupTests
     Public Sub DoPageSetupOkKeepsTheChangesCancelDropsThem()
         Dim f As clsReportFormat = FormatStoreTests.NewFormat("页面", "")
         Dim ps As clsPageSetup = f.Report.PageSetup
+        f.Report.FlexFormat.BodyForeColor = Color.Blue
         ' The header as the editor keeps it: RTF, with characters above U+00FF as \u escapes.
         ps.PageHeader = "{\rtf1\ansi\deff0{\fonttbl{\f0 SimSun;}}\f0\fs18 \u21046?\u-30616?\u20154?\u-230?[#R] Q1\par [#CD]\par}"
         Dim ok As Boolean, errors As New List(Of Exception)
@@ -77,6 +78,14 @@ Public Class PageSetupTests
                                                     GridTests.ClickAt(size.Parent, New Point(size.Right + 15 + 4 * 24, size.Top + 10))
                                                     rtf.Select(rtf.Text.IndexOf("[#CD]"), 0)
                                                     GridTests.ClickAt(size.Parent, New Point(size.Right + 15 + 5 * 24, size.Top + 10))
+                                                    ' A selection over several fonts takes no size or font from the boxes, and raises no error.
+                                                    rtf.SelectAll()
+                                                    Try
+                                                        size.Text = "12"
+                                                        Ctl(d, "ucmbFont").SelectedIndex = If(Ctl(d, "ucmbFont").SelectedIndex = 0, 1, 0)
+                                                    Catch ex As Exception
+                                                        errors.Add(ex)
+                                                    End Try
                                                     Ctl(d, "btnFooterFont").PerformClick()
                                                 End Sub),
                          [Step]("Font", Sub(fd As Form)
@@ -92,6 +101,8 @@ Public Class PageSetupTests
                                              cd.Controls.OfType(Of Panel).First(Function(p) p.GetType Is GetType(Panel)).BackColor = Color.Orange
                                              PressOK(cd)
                                          End Sub),
+                         [Step]("dlgPageSetup", Sub(d As Form) Ctl(d, "btnBodyFont").PerformClick()),
+                         [Step]("Font", AddressOf PressOK),
                          [Step]("dlgPageSetup", Sub(d As Form)
                                                     ' The width of "Qty" typed in mm in the column list.
                                                     Dim tabs As Object = Ctl(d, "Page1")
@@ -125,6 +136,8 @@ Public Class PageSetupTests
         End Using
         Assert.True(ps.PageFooterFont.Bold)
         Assert.Equal(Color.Orange.ToArgb, f.Report.FlexFormat.FixedRowBackColor.ToArgb)
+        ' The body font dialog starts from the body colour, so OK on it keeps the colour.
+        Assert.Equal(Color.Blue.ToArgb, f.Report.FlexFormat.BodyForeColor.ToArgb)
         Assert.Equal(113, f.Report.DispColumns.ItemByName("Qty").Width)
         Assert.Equal("4", ComFun.GetProKeyValue("ReportSetup", "PageSetup_SelectedTab"))
 
