@@ -39,6 +39,7 @@ Public Class frmProperty
             WriteProKeyValue("ReportSetup", "PropertyGrid_YSize", Me.Size.Height.ToString)
             WriteProKeyValue("ReportSetup", "PropertyGrid_Splitter_Top", Me.Splitter1.SplitPosition.ToString)
         End If
+        MyBase.OnVisibleChanged(e)
     End Sub
     Private Sub frmProperty_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
@@ -144,7 +145,7 @@ Public Class frmProperty
     Private Sub DoFillPropertyGrid()
         If Me.cmbObject.SelectedIndex < 0 Then
             '没有选择图像对象
-            Me.cmbObject.Items.Clear()
+            Me.vsItems.Rows.Count = Me.vsItems.Rows.Fixed
         Else
             ' The host fills vsItems for the selected name.
             RaiseEvent FillPropertyGrid(Me, New FillPropertyGridEventArgs(CStr(Me.cmbObject.SelectedItem), Me.vsItems))
@@ -322,7 +323,7 @@ Public Class frmProperty
                     ' 20, cSize is 15, so the swatch is 22 by 15, because 22.5 rounds to even.
                     cSize = CInt(IIf(.Rows(e.Row).Height = -1, .Rows.DefaultSize, .Rows(e.Row).Height) - 5)   '边框为1，各考虑2象素余量
                     rCell = New Rectangle(e.Bounds.Left + 2, e.Bounds.Top + 2, cSize * 1.5, cSize)
-                    e.Graphics.DrawRectangle(New Pen(Color.Black), rCell)
+                    e.Graphics.DrawRectangle(Pens.Black, rCell)
                     ' This moves the fill one pixel in and shrinks it by one, so the black
                     ' outline drawn above stays visible.
                     rCell.Offset(1, 1) : rCell.Size = New System.Drawing.Size(rCell.Width - 1, rCell.Height - 1)
@@ -332,6 +333,7 @@ Public Class frmProperty
                     rc = New RectangleF(e.Bounds.Left + cSize + 15, e.Bounds.Top + 2, .Cols(e.Col).Width - cSize - 15, cSize)
                     brBack.Color = .ForeColor
                     e.Graphics.DrawString(contColor.Name, .Font, brBack, rc)
+                    brBack.Dispose()
                     e.Handled = True
                 End If
             End If

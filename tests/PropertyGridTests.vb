@@ -122,6 +122,10 @@ Public Class PropertyGridTests
             Assert.Equal("Button9", After("Name"))
             Assert.Equal(New Object() {"Host", "Button9"}, Cmb.Items.Cast(Of Object).ToArray)
             Assert.Equal("Button9", Pop.ObjectName)
+            ' A name not in the list leaves the list and empties the grid.
+            Pop.ObjectName = "NoSuch"
+            Assert.Equal(2, Cmb.Items.Count)
+            Assert.Equal(1, Grid.Rows.Count)
         Finally
             CloseAll()
         End Try
@@ -139,8 +143,11 @@ Public Class PropertyGridTests
             popup.Bounds = New Rectangle(420, 330, 300, 360)
             popup.Controls.OfType(Of Splitter).Single.SplitPosition = 250
             KeepPopup = False
+            Dim hidden As Integer
+            AddHandler popup.VisibleChanged, Sub(s, e) hidden += 1
             GridTests.ClickAt(Owner, New Point(20, 20))
             Assert.False(popup.Visible)
+            Assert.Equal(1, hidden)
             Assert.False(Pop.PopupShowing)
             Dim NextPop As New clsPopupPropertyGrid
             NextPop.AddOwnForm(Owner)
