@@ -315,22 +315,25 @@ Public Class clsReportFormat
         Dim dlgPrint As frmPreview
         dlgPrint = New frmPreview
         AddHandler dlgPrint.TranslateSymbol, AddressOf dlgP_TranslateSymbol
-        With dlgPrint
-            .PageSetup = Report.PageSetup
-            .Flex = Flex
-            .GenerateDocument()
-            ' True shows the preview modally. False prints directly, and bChoose is passed through
-            ' to the print call.
-            If bPreview = True Then
-                .ShowDialog()
-            Else
-                .DoPrint(bChoose)
-            End If
-        End With
-        ' The handler is removed and the dialog disposed once the preview closes or printing
-        ' returns.
-        RemoveHandler dlgPrint.TranslateSymbol, AddressOf dlgP_TranslateSymbol
-        dlgPrint.Dispose()
+        Try
+            With dlgPrint
+                .PageSetup = Report.PageSetup
+                .Flex = Flex
+                .GenerateDocument()
+                ' True shows the preview modally. False prints directly, and bChoose is passed through
+                ' to the print call.
+                If bPreview = True Then
+                    .ShowDialog()
+                Else
+                    .DoPrint(bChoose)
+                End If
+            End With
+        Finally
+            ' The handler is removed and the dialog disposed once the preview closes or printing
+            ' returns, or fails.
+            RemoveHandler dlgPrint.TranslateSymbol, AddressOf dlgP_TranslateSymbol
+            dlgPrint.Dispose()
+        End Try
 
     End Sub
 
