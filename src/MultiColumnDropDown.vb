@@ -61,7 +61,6 @@ Partial Friend Class MultiColumnDropDown
         If ComboList.StartsWith("|") Then ComboList = ComboList.Substring(1)
 
         arr = ComboList.Split("|"c)
-        itemdata = ""
         '''''''''''''''''''''''''''
         ' 逐行向下拉列表中添加数据
         For J = arr.GetLowerBound(0) To arr.GetUpperBound(0)
