@@ -1,4 +1,0 @@
-Partial Public Class dlgPageSetup
-	Inherits System.Windows.Forms.Form
-
-End Class
