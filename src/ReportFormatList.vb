@@ -154,8 +154,7 @@ Public Class ReportFormatList
             If .Row < .Rows.Fixed Or .Row >= .Rows.Count Then
                 Exit Sub
             End If
-            ' Index 1 is colFormatName and has to follow Enum_Col if the columns change.
-            txtFormatName.Text = .Item(.Row, 1)
+            txtFormatName.Text = .Item(.Row, Enum_Col.colFormatName)
         End With
     End Sub
 End Class

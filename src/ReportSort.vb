@@ -55,11 +55,9 @@ Public Class ReportSort
                     ' An item whose column is not in SortColumns keeps a row showing only its
                     ' number.
                     If Not sortcol Is Nothing Then
-                        ' Literal columns 1-3 here must stay in step with Enum_Col and the
-                        ' ColumnInfo layout.
-                        .Item(i, 1) = sortcol.Desc
-                        .SetCellCheck(i, 2, CType(IIf(sortItem.SortType = Enum_SortType.EST_Asc, C1.Win.C1FlexGrid.CheckEnum.Checked, C1.Win.C1FlexGrid.CheckEnum.Unchecked), C1.Win.C1FlexGrid.CheckEnum))
-                        .SetCellCheck(i, 3, CType(IIf(sortItem.SortType = Enum_SortType.EST_Desc, C1.Win.C1FlexGrid.CheckEnum.Checked, C1.Win.C1FlexGrid.CheckEnum.Unchecked), C1.Win.C1FlexGrid.CheckEnum))
+                        .Item(i, Enum_Col.colItem) = sortcol.Desc
+                        .SetCellCheck(i, Enum_Col.colAscend, CType(IIf(sortItem.SortType = Enum_SortType.EST_Asc, C1.Win.C1FlexGrid.CheckEnum.Checked, C1.Win.C1FlexGrid.CheckEnum.Unchecked), C1.Win.C1FlexGrid.CheckEnum))
+                        .SetCellCheck(i, Enum_Col.colDescend, CType(IIf(sortItem.SortType = Enum_SortType.EST_Desc, C1.Win.C1FlexGrid.CheckEnum.Checked, C1.Win.C1FlexGrid.CheckEnum.Unchecked), C1.Win.C1FlexGrid.CheckEnum))
                     End If
                 End If
             Next
@@ -153,8 +151,8 @@ Public Class ReportSort
                         If Not sortcolumn Is Nothing Then
                             sortitem.ColName = sortcolumn.ColName
                             .Item(e.Row, e.Col) = sortcolumn.Desc
-                            .SetCellCheck(e.Row, 2, CType(IIf(sortitem.SortType = Enum_SortType.EST_Asc, C1.Win.C1FlexGrid.CheckEnum.Checked, C1.Win.C1FlexGrid.CheckEnum.Unchecked), C1.Win.C1FlexGrid.CheckEnum))
-                            .SetCellCheck(e.Row, 3, CType(IIf(sortitem.SortType = Enum_SortType.EST_Desc, C1.Win.C1FlexGrid.CheckEnum.Checked, C1.Win.C1FlexGrid.CheckEnum.Unchecked), C1.Win.C1FlexGrid.CheckEnum))
+                            .SetCellCheck(e.Row, Enum_Col.colAscend, CType(IIf(sortitem.SortType = Enum_SortType.EST_Asc, C1.Win.C1FlexGrid.CheckEnum.Checked, C1.Win.C1FlexGrid.CheckEnum.Unchecked), C1.Win.C1FlexGrid.CheckEnum))
+                            .SetCellCheck(e.Row, Enum_Col.colDescend, CType(IIf(sortitem.SortType = Enum_SortType.EST_Desc, C1.Win.C1FlexGrid.CheckEnum.Checked, C1.Win.C1FlexGrid.CheckEnum.Unchecked), C1.Win.C1FlexGrid.CheckEnum))
                         Else
                             sortitem.ColName = ""
                             .Item(e.Row, e.Col) = ""
@@ -165,12 +163,12 @@ Public Class ReportSort
                     ' both boxes can show unchecked.
                     If .GetCellCheck(e.Row, e.Col) = C1.Win.C1FlexGrid.CheckEnum.Checked Then
                         sortitem.SortType = Enum_SortType.EST_Asc
-                        .SetCellCheck(e.Row, 3, C1.Win.C1FlexGrid.CheckEnum.Unchecked)
+                        .SetCellCheck(e.Row, Enum_Col.colDescend, C1.Win.C1FlexGrid.CheckEnum.Unchecked)
                     End If
                 Case Enum_Col.colDescend
                     If .GetCellCheck(e.Row, e.Col) = C1.Win.C1FlexGrid.CheckEnum.Checked Then
                         sortitem.SortType = Enum_SortType.EST_Desc
-                        .SetCellCheck(e.Row, 2, C1.Win.C1FlexGrid.CheckEnum.Unchecked)
+                        .SetCellCheck(e.Row, Enum_Col.colAscend, C1.Win.C1FlexGrid.CheckEnum.Unchecked)
                     End If
             End Select
         End With

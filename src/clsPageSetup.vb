@@ -168,13 +168,13 @@ Public Class clsPageSetup
     Public Sub InitialInsertSymbols()
         With InsertSymbols
             .Clear()
-            .Add("@@PageNo@@", Map_S_T("页号"))
-            .Add("@@PageCount@@", Map_S_T("页数"))
-            .Add("#T", Map_S_T("标题"))
-            .Add("#CD", Map_S_T("日期"))
-            .Add("#CM", Map_S_T("时间"))
-            .Add("#CN", Map_S_T("公司名称"))
-            .Add("#R", Map_S_T("制表人"))
+            .Add(C_InsertPage, Map_S_T("页号"))
+            .Add(C_InsertPageCount, Map_S_T("页数"))
+            .Add(C_InsertTitle, Map_S_T("标题"))
+            .Add(C_InsertDate, Map_S_T("日期"))
+            .Add(C_InsertTime, Map_S_T("时间"))
+            .Add(C_InsertCompanyName, Map_S_T("公司名称"))
+            .Add(C_InsertPreparer, Map_S_T("制表人"))
         End With
     End Sub
     Public Sub New()

@@ -359,14 +359,13 @@ Partial Public Class dlgPageSetup
                     col = FlexFormat.DisplayColumns.Item(i)
                     .Rows.Count += 1
                     inrow = .Rows.Count - 1
-                    ' The column order 0 to 7 is fixed: description, type, alignment, width in mm,
-                    ' system hidden, user hidden, fore colour, back colour.
-                    .Item(inrow, 0) = col.Desc
-                    .Item(inrow, 1) = col.DataTypeDesc
-                    .Item(inrow, 2) = col.ColAlignDesc
-                    .Item(inrow, 3) = Format(ConvertPixelToMM(col.Width), "0.00")
-                    .SetCellCheck(inrow, 4, IIf(col.SysHidden, CheckEnum.Checked, CheckEnum.Unchecked))
-                    .SetCellCheck(inrow, 5, IIf(col.UserHidden, CheckEnum.Checked, CheckEnum.Unchecked))
+                    ' The width is shown in mm.
+                    .Item(inrow, Enum_vsCol.ecolColName) = col.Desc
+                    .Item(inrow, Enum_vsCol.ecolDataType) = col.DataTypeDesc
+                    .Item(inrow, Enum_vsCol.ecolAlignment) = col.ColAlignDesc
+                    .Item(inrow, Enum_vsCol.ecolWidth) = Format(ConvertPixelToMM(col.Width), "0.00")
+                    .SetCellCheck(inrow, Enum_vsCol.ecolSysHidden, IIf(col.SysHidden, CheckEnum.Checked, CheckEnum.Unchecked))
+                    .SetCellCheck(inrow, Enum_vsCol.ecolUserHidden, IIf(col.UserHidden, CheckEnum.Checked, CheckEnum.Unchecked))
 
                     ' Styles are named by row number, e.g. "Cell-3ForeColor", so a refill reuses
                     ' and overwrites them instead of adding new ones.
@@ -379,7 +378,7 @@ Partial Public Class dlgPageSetup
                     ' The fore colour is painted as the cell background so the cell works as a
                     ' colour swatch.
                     cs.BackColor = col.ForeColor
-                    .SetCellStyle(inrow, 6, cs)
+                    .SetCellStyle(inrow, Enum_vsCol.ecolForeColor, cs)
 
                     sKey = "Cell-" & inrow & "BackColor"
                     cs = .Styles.Item(sKey)
@@ -388,7 +387,7 @@ Partial Public Class dlgPageSetup
                         cs = .Styles.Item(sKey)
                     End If
                     cs.BackColor = col.BackColor
-                    .SetCellStyle(inrow, 7, cs)
+                    .SetCellStyle(inrow, Enum_vsCol.ecolBackColor, cs)
 
                     ' The column name kept on the row ties the grid row back to its clsColumn.
                     .Rows(inrow).UserData = col.ColName
