@@ -112,11 +112,11 @@ Partial Friend Class MultiColumnDropDown
         r = grid.RectangleToScreen(r)
         Me.Location = New Point(r.Left, r.Bottom)
 
-        Dim visRows, Height, Width, maxW As Integer
+        Dim visRows, Height, Width, colCount As Integer
         _flex.AutoSizeCols(4)
         visRows = Math.Min(maxRows, _flex.Rows.Count)
-        maxW = _flex.Cols.Count
-        Width = _flex.Cols(maxW - 1).Right + 2
+        colCount = _flex.Cols.Count
+        Width = _flex.Cols(colCount - 1).Right + 2
         ' Each +2 leaves room for the grid's single border. With maxRows 8, 20 rows and a row
         ' height of 18, the height is 8*18+2 = 146, and the scroll bar width is added to the
         ' width.

@@ -20,7 +20,7 @@ Public Class ReportFilter
     Public Event Apply As EventHandler
     Public Event LookupColValue As LookColValueEventHandler
 
-    Private Sub dlgFilter_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ReportFilter_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Initialvs()
     End Sub
     Private Sub AutoFillvsEntryCol()

@@ -27,7 +27,7 @@ Public Class ReportFormatList
     Public Event ApplyFormat(ByVal Sender As Object, ByVal e As ApplyFormatEventArgs)
     Public Event SaveCurrentFormat As ApplyFormatEventHandler
 
-    Private Sub dlgRepportFormatList_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ReportFormatList_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Loading fills the grid from Title, so Title must be set before the control loads.
         btnRefresh.PerformClick()
     End Sub

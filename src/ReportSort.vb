@@ -18,7 +18,7 @@ Public Class ReportSort
     ''' <summary>
     ''' Clears the grid when the control loads, so no rows show until Display is called.
     ''' </summary>
-    Private Sub dlgFilter_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ReportSort_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Initialvs()
     End Sub
 

@@ -223,8 +223,8 @@ Public Class clsPageSetup
             .SetAttribute("PageHeader", PageHeader.ToString)
             .SetAttribute("PageFooter", PageFooter.ToString)
             .SetAttribute("PageFooterAlign", PageFooterAlign.ToString)
-            Dim datines As Byte() = SerializeObject(PageFooterFont)
-            .SetAttribute("PageFooterFont", New Utility.HexEncoding().ToString(datines))
+            Dim fontBytes As Byte() = SerializeObject(PageFooterFont)
+            .SetAttribute("PageFooterFont", New Utility.HexEncoding().ToString(fontBytes))
             .SetAttribute("PageFooterForeColor", PageFooterForeColor.ToArgb.ToString)
             .SetAttribute("Caption", Caption.ToString)
 
@@ -306,8 +306,8 @@ Public Class clsPageSetup
 
             Dim ser As New Utility.HexEncoding()
             Dim fontstr As String = .GetAttribute("PageFooterFont")
-            Dim datines As Byte() = ser.GetBytes(fontstr, 0)
-            PageFooterFont = DirectCast(DeserializeObject(datines), System.Drawing.Font)
+            Dim fontBytes As Byte() = ser.GetBytes(fontstr, 0)
+            PageFooterFont = DirectCast(DeserializeObject(fontBytes), System.Drawing.Font)
 
             PageFooterForeColor = Color.FromArgb(CInt(.GetAttribute("PageFooterForeColor")))
             Caption = .GetAttribute("Caption")

@@ -262,16 +262,16 @@ Friend Class FormMessageFilter
     ''' </summary>
     Private Sub OnMouseDown()
         ' Translate to the current global location of the mouse.
-        Dim clientLocation As Point = Cursor.Position
+        Dim screenLocation As Point = Cursor.Position
 
         ' Is the mouse in the dropdown form? If we were a fancy textbox we should also include
         ' the mouse being in our own client area.
         Dim popuppropertyForm = DirectCast(PopupForm, frmProperty)
         ' Bounds of a top-level form and Cursor.Position are both screen coordinates, so they
         ' compare directly.
-        If popuppropertyForm.Bounds.Contains(clientLocation) = False Then
+        If popuppropertyForm.Bounds.Contains(screenLocation) = False Then
             ' Raise the event
-            Dim args As New PopupCancelEventArgs(PopupForm, clientLocation)
+            Dim args As New PopupCancelEventArgs(PopupForm, screenLocation)
             RaiseEvent PopupCancel(Me, args)
 
             ' If the event handler didn't cancel it, close the dropdown.

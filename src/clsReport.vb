@@ -280,16 +280,16 @@ Imports ComFun
                 strFilterOne = If(cColumn Is Nothing, "", cColumn.ColName)
                 If strFilterOne <> "" Then
                     ' This relies on the value comparers being numbered at or below EC_LessEqual in
-                    ' Enum_Comparer. Everything after it (Like, BeginWith, null and zero tests)
+                    ' Enum_Comparer. Everything after it (Include, Like, empty and true/false tests)
                     ' goes to the Else branch, so reordering that enum moves comparers between
                     ' branches.
-                    If cCondition.comparer <= Enum_Comparer.EC_LessEqual Then
+                    If cCondition.Comparer <= Enum_Comparer.EC_LessEqual Then
                         ' An empty value becomes a Null test, except on Float and Boolean columns,
                         ' which still compare against the converted value. The negated comparers
                         ' turn into "Not ... Is Null".
                         If ModuleCommonFunction.IsEmptyStr(cCondition.Value) And _
                             (Not (cColumn.DataType = Enum_ColDataType.CDT_Float Or cColumn.DataType = Enum_ColDataType.CDT_Boolean)) Then
-                            Select Case cCondition.comparer
+                            Select Case cCondition.Comparer
                                 Case Enum_Comparer.EC_NotEqual, Enum_Comparer.EC_NotInclude, Enum_Comparer.EC_NotLike
                                     strFilterOne = "Not " & strFilterOne & " Is Null "
                                 Case Else
@@ -326,7 +326,7 @@ Imports ComFun
                             ' a value on day D, s is D and s1 is D+1. So Equal means ">= D And <
                             ' D+1", and GreaterThan starts at D+1.
                             If cColumn.DataType = Enum_ColDataType.CDT_Date Then
-                                Select Case cCondition.comparer
+                                Select Case cCondition.Comparer
                                     Case Enum_Comparer.EC_Equal
                                         strFilterOne = "(" & strFilterOne & " >= " & s & " And " & strFilterOne & " < " & s1 & ")"
                                     Case Enum_Comparer.EC_NotEqual
@@ -341,7 +341,7 @@ Imports ComFun
                                         strFilterOne &= " < " & s1
                                 End Select
                             Else
-                                Select Case cCondition.comparer
+                                Select Case cCondition.Comparer
                                     Case Enum_Comparer.EC_Equal
                                         strFilterOne &= " = " & s
                                     Case Enum_Comparer.EC_NotEqual
@@ -360,10 +360,10 @@ Imports ComFun
                             End If
                         End If
                     Else
-                        Select Case cCondition.comparer
+                        Select Case cCondition.Comparer
                             Case Enum_Comparer.EC_Include
-                                ' Like puts % on both sides, which matches the text anywhere.
-                                ' BeginWith only adds the trailing %.
+                                ' Include puts % on both sides, which matches the text anywhere.
+                                ' Like only adds the trailing %.
                                 strFilterOne = strFilterOne & " Like '" & strWildCard & QuoteText(cCondition.Value) & strWildCard & "'"
                             Case Enum_Comparer.EC_NotInclude
                                 strFilterOne = "Not " & strFilterOne & " Like '" & strWildCard & QuoteText(cCondition.Value) & strWildCard & "'"
@@ -471,7 +471,7 @@ Imports ComFun
         cEle = cElement("FilterColumns") : If Not cEle Is Nothing Then FilterColumns.XmlDeSerialize(cEle.InnerXml)
         cEle = cElement("SortColumns") : If Not cEle Is Nothing Then SortColumns.XmlDeSerialize(cEle.InnerXml)
         cEle = cElement("FilterConditions") : If Not cEle Is Nothing Then FilterConditions.XmlDeSerialize(cEle.InnerXml)
-        cEle = cElement("FindString") : If Not cEle Is Nothing Then FindString.XmlDeSerialize(cEle.innerxml)
+        cEle = cElement("FindString") : If Not cEle Is Nothing Then FindString.XmlDeSerialize(cEle.InnerXml)
         cEle = cElement("SortItems") : If Not cEle Is Nothing Then SortItems.XmlDeSerialize(cEle.InnerXml)
         cEle = cElement("PageSetup") : If Not cEle Is Nothing Then PageSetup.XmlDeSerialize(cEle.InnerXml)
     End Sub

@@ -369,7 +369,7 @@ Public Class clsReportFormat
         Finally
             Try
                 ds.Dispose()
-            Catch exex As Exception
+            Catch ex As Exception
             End Try
 
         End Try
@@ -513,7 +513,7 @@ Public Class clsReportFormat
                         style.DataType = System.Type.GetType("System.String")
                     Case Enum_ColDataType.CDT_Integer
                         style.DataType = System.Type.GetType("System.Int32")
-                        ' For Integer and Figure the format is set even when empty. For other
+                        ' For Integer and Float the format is set even when empty. For other
                         ' types, only a non-empty Format below replaces the style's format.
                         style.Format = col.Format
                     Case Enum_ColDataType.CDT_Float

@@ -199,7 +199,7 @@ Public Class frmProperty
             If cp Is Nothing Then Exit Sub
             ' The event starts with the cell text. Its Value is replaced by the converted
             ' value before it is raised.
-            Dim eevent As New EditPropValueEventArgs(Me.ObjectName, cp.PropertyName, vsItems.Item(e.Row, e.Col), False)
+            Dim objArgs As New EditPropValueEventArgs(Me.ObjectName, cp.PropertyName, vsItems.Item(e.Row, e.Col), False)
 
             Select Case UCase(cp.PropertyValue.GetType.Name)
                 Case "INTEGER", "INT32"  '32
@@ -235,8 +235,8 @@ Public Class frmProperty
                     cp.PropertyValue = e.Value      'e.Value 为颜色对象
                     vsItems.Item(e.Row, e.Col) = e.Value.ToString
             End Select
-            eevent.Value = cp.PropertyValue
-            RaiseEvent AfterEditPropValue(Me, eevent)
+            objArgs.Value = cp.PropertyValue
+            RaiseEvent AfterEditPropValue(Me, objArgs)
             ' The list entry is renamed only after the AfterEditPropValue handlers have run.
             If cp.PropertyName = "Name" Then
                 '修改名称，需要修改名称列表
@@ -282,18 +282,18 @@ Public Class frmProperty
             Else
                 .ComboList = ""
             End If
-            Dim eevent As New EditPropValueEventArgs(Me.ObjectName, cp.PropertyName, vsItems.Item(e.Row, e.Col), False)
-            eevent.ComboList = .ComboList
+            Dim objArgs As New EditPropValueEventArgs(Me.ObjectName, cp.PropertyName, vsItems.Item(e.Row, e.Col), False)
+            objArgs.ComboList = .ComboList
             '---------------------------------
             '触发事件
-            RaiseEvent BeforeEditPropValue(Me, eevent)
+            RaiseEvent BeforeEditPropValue(Me, objArgs)
             '---------------------------------
-            e.Cancel = eevent.Cancel
+            e.Cancel = objArgs.Cancel
             ' The host may cancel the edit or replace the list. A replaced list is applied
             ' only when the edit is not cancelled.
             If Not e.Cancel Then
                 '-----更改属性列表内容
-                .ComboList = eevent.ComboList
+                .ComboList = objArgs.ComboList
             End If
         End With
     End Sub
