@@ -137,33 +137,32 @@ Public Module ModuleCommon
     ''' text. There is no leading "|", so the list is not editable.
     ''' </summary>
     Function GetAlignmentListString() As String
-        Dim bu As String = ""
-        bu = "文字对齐"
-        bu = bu + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.LeftTop, String) + _
+        Dim str As String = "文字对齐"
+        str = str + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.LeftTop, String) + _
             ";" + GetAlignmentDesc(C1.Win.C1FlexGrid.TextAlignEnum.LeftTop)
-        bu = bu + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.LeftCenter, String) + _
+        str = str + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.LeftCenter, String) + _
            ";" + GetAlignmentDesc(C1.Win.C1FlexGrid.TextAlignEnum.LeftCenter)
-        bu = bu + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.LeftBottom, String) + _
+        str = str + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.LeftBottom, String) + _
           ";" + GetAlignmentDesc(C1.Win.C1FlexGrid.TextAlignEnum.LeftBottom)
-        bu = bu + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.CenterTop, String) + _
+        str = str + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.CenterTop, String) + _
         ";" + GetAlignmentDesc(C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
-        bu = bu + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter, String) + _
+        str = str + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter, String) + _
         ";" + GetAlignmentDesc(C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter)
-        bu = bu + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.CenterBottom, String) + _
+        str = str + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.CenterBottom, String) + _
        ";" + GetAlignmentDesc(C1.Win.C1FlexGrid.TextAlignEnum.CenterBottom)
-        bu = bu + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.RightTop, String) + _
+        str = str + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.RightTop, String) + _
        ";" + GetAlignmentDesc(C1.Win.C1FlexGrid.TextAlignEnum.RightTop)
-        bu = bu + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.RightCenter, String) + _
+        str = str + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.RightCenter, String) + _
       ";" + GetAlignmentDesc(C1.Win.C1FlexGrid.TextAlignEnum.RightCenter)
-        bu = bu + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, String) + _
+        str = str + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, String) + _
      ";" + GetAlignmentDesc(C1.Win.C1FlexGrid.TextAlignEnum.RightBottom)
-        bu = bu + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.GeneralTop, String) + _
+        str = str + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.GeneralTop, String) + _
    ";" + GetAlignmentDesc(C1.Win.C1FlexGrid.TextAlignEnum.GeneralTop)
-        bu = bu + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.GeneralCenter, String) + _
+        str = str + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.GeneralCenter, String) + _
 ";" + GetAlignmentDesc(C1.Win.C1FlexGrid.TextAlignEnum.GeneralCenter)
-        bu = bu + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.GeneralBottom, String) + _
+        str = str + "|#" + CType(C1.Win.C1FlexGrid.TextAlignEnum.GeneralBottom, String) + _
          ";" + GetAlignmentDesc(C1.Win.C1FlexGrid.TextAlignEnum.GeneralBottom)
-        Return bu
+        Return str
     End Function
 
     ''' <summary>

@@ -253,7 +253,7 @@ Partial Public Class PSFlexGrid
 
                 If e.KeyCode = Windows.Forms.Keys.Enter Then
 
-                    et = New PSEditEventArgs(mEditRow, mEditCol, CType(.Color, System.Drawing.Color))
+                    et = New PSEditEventArgs(mEditRow, mEditCol, .Color)
                     et.Cancel = False
 
                     RaiseEvent PSAfterEdit(Me, et)
@@ -283,7 +283,7 @@ Partial Public Class PSFlexGrid
 
         Try
             With uColorCombo
-                et = New PSEditEventArgs(mEditRow, mEditCol, CType(.Color, System.Drawing.Color))
+                et = New PSEditEventArgs(mEditRow, mEditCol, .Color)
                 et.Cancel = False
 
                 ' Every color change is reported at once, before Enter is pressed.

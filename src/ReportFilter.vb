@@ -259,8 +259,6 @@ Public Class ReportFilter
                     If objColumn Is Nothing Then Exit Sub
                     .ComboList = objColumn.List
                     e.Value = .GetData(e.Row, e.Col)
-                    objColumn = FilterColumns.ItemByName(objCondition.ColName)
-                    If objColumn Is Nothing Then Exit Sub
                     ' Columns with a list preselect the stored value through ItemData.
                     If Not IsEmptyStr(objColumn.List) Then e.ItemData = CStr(objCondition.Value)
                 Case Enum_Col.colOrAnd

@@ -1,4 +1,3 @@
-Imports VB = Microsoft.VisualBasic
 Public Class TranslateSymbolEventArgs
     Inherits EventArgs
     Public Symbol As String

@@ -137,7 +137,7 @@ Public Class clsPageSetup
         dlg.PageHeader = PageHeader
         dlg.PageFooterAlign = PageFooterAlign
         dlg.PageFooterFont = PageFooterFont
-        dlg.PageFooterForeColor = CType(PageFooterForeColor, Drawing.Color)
+        dlg.PageFooterForeColor = PageFooterForeColor
         dlg.AlignHCenter = AlignHCenter
         dlg.AlignVCenter = AlignVCenter
         If dlg.ShowDialog() = DialogResult.OK Then
@@ -312,9 +312,9 @@ Public Class clsPageSetup
             PageFooterForeColor = Color.FromArgb(CInt(.GetAttribute("PageFooterForeColor")))
             Caption = .GetAttribute("Caption")
 
-            xmlChild = CType(.Item("InsertSymbols"), XmlElement)
+            xmlChild = .Item("InsertSymbols")
             InsertSymbols.XmlDeSerialize(xmlChild.InnerXml)
-            xmlChild = CType(.Item("FlexFormat"), XmlElement)
+            xmlChild = .Item("FlexFormat")
             FlexFormat.XmlDeSerialize(xmlChild.InnerXml)
         End With
         doc = Nothing

@@ -156,12 +156,6 @@ Public Class clsPopupPropertyGrid
     Public Sub New()
         MyBase.New()
 
-        Filter = Nothing
-        mPopupForm = Nothing
-        mOwnerForm = Nothing
-        mPopupShowing = False
-
-
         ' The filter wraps the popup, so the popup must exist before the filter is built.
         mPopupForm = New frmProperty
 
@@ -283,7 +277,6 @@ Friend Class FormMessageFilter
     End Sub
 
     Public Sub New(ByVal Popup As IPopupPropertyGrid)
-        mPopupForm = Nothing
         mPopupForm = Popup
 
     End Sub

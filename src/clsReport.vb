@@ -228,7 +228,6 @@ Imports ComFun
                     End If
                 Next
             End If
-            bCols = Nothing
 
         Catch ex As Exception
             ' The error is shown and not rethrown, so the lists may be left partly rebuilt.
@@ -243,8 +242,7 @@ Imports ComFun
     Public Function SortString() As String
         Dim strSort As String = ""
         For Each sr As clsSortItem In SortItems
-            Dim strOne As String
-            strOne = sr.ColName
+            Dim strOne As String = sr.ColName
             If sr.SortType <> Enum_SortType.EST_Asc Then
                 strOne &= " DESC"
             End If
@@ -401,8 +399,7 @@ Imports ComFun
                             Case Enum_OrAnd.OA_And
                                 strFilterOne &= " And "
                             Case Enum_OrAnd.OA_Or
-                                If intGroup Mod 2 = 0 Then
-                                Else
+                                If intGroup Mod 2 <> 0 Then
                                     strFilterOne &= ") "
                                     intGroup += 1
                                 End If
@@ -415,8 +412,7 @@ Imports ComFun
             Next
 
             ' close an open bracket
-            If intGroup Mod 2 = 0 Then
-            Else
+            If intGroup Mod 2 <> 0 Then
                 strFilter &= ") "
                 intGroup += 1
             End If

@@ -71,20 +71,16 @@ Public Class clsReportFormat
         End Set
     End Property
     Public Sub AutoSizeColWidth(ByVal vsFlex As PSFlexGrid)
-        Dim vsF As PSFlexGrid
-
         If Not TypeOf vsFlex Is PSFlexGrid Then
             AlertError("Invalid flex type. Error occurs at clsReport.AutoSizeWidth().")
             Exit Sub
         End If
-        vsF = vsFlex
 
         ' Redraw is off while sizing so the grid repaints once at the end instead of per column.
-        vsF.Redraw = False
-        vsF.AutoSizeCols()
+        vsFlex.Redraw = False
+        vsFlex.AutoSizeCols()
 
-        vsF.Redraw = True
-        vsF = Nothing
+        vsFlex.Redraw = True
     End Sub
     ''' <summary>
     ''' Splits a column description on vbCr into caption lines, one per fixed header row. For

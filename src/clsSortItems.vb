@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On 
-Imports VB = Microsoft.VisualBasic
 <Serializable()> Public Class clsSortItem
     Inherits ComFun.clsPSCollectionItem
 

@@ -29,7 +29,7 @@ Partial Public Class dlgPageSetup
     End Sub
 
     Private Sub rtfHeader_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rtfHeader.SelectionChanged
-        Dim i As Long
+        Dim i As Integer
         ' SelectionFont is Nothing when the selection mixes fonts. The font controls then keep
         ' their last values and only the alignment buttons are updated.
         If Not rtfHeader.SelectionFont Is Nothing Then
@@ -37,8 +37,8 @@ Partial Public Class dlgPageSetup
             ' not re-select the item and re-apply the font.
             If ucmbFont.Text <> rtfHeader.SelectionFont.Name Then
                 For i = 0 To ucmbFont.Items.Count - 1
-                    If ucmbFont.Items.Item(CType(i, Integer)).DataValue = rtfHeader.SelectionFont.Name Then
-                        ucmbFont.SelectedIndex = CType(i, Integer)
+                    If ucmbFont.Items.Item(i).DataValue = rtfHeader.SelectionFont.Name Then
+                        ucmbFont.SelectedIndex = i
                         Exit For
                     End If
                 Next
@@ -363,9 +363,8 @@ Partial Public Class dlgPageSetup
 
     Private Sub vsCols_PSAfterEdit(ByVal sender As Object, ByVal e As PSEditEventArgs) Handles vsCols.PSAfterEdit
         Dim c As clsColumn
-        Dim vsCol As PSFlexGrid = vsCols
         ' Each row's UserData holds the column name. Rows with no matching column are ignored.
-        c = FlexFormat.DisplayColumns.ItemByName(vsCol.Rows(e.Row).UserData)
+        c = FlexFormat.DisplayColumns.ItemByName(vsCols.Rows(e.Row).UserData)
         If c Is Nothing Then Exit Sub
 
         Select Case e.Col
@@ -373,25 +372,25 @@ Partial Public Class dlgPageSetup
                 ' Store the alignment code from ItemData, then show its description in the cell
                 ' instead of the code.
                 c.ColAlign = e.ItemData
-                vsCol.Item(e.Row, e.Col) = c.ColAlignDesc
+                vsCols.Item(e.Row, e.Col) = c.ColAlignDesc
             Case Enum_vsCol.ecolWidth
                 ' Input that is not numeric leaves Width unchanged. The cell is rewritten from the
                 ' stored pixel width in mm with two decimals, so a bad entry reverts.
                 If IsNumeric(e.Value) Then
                     c.Width = ConvertMMToPixel(e.Value)
                 End If
-                vsCol.Item(e.Row, e.Col) = Format(ConvertPixelToMM(c.Width), "0.00")
+                vsCols.Item(e.Row, e.Col) = Format(ConvertPixelToMM(c.Width), "0.00")
             Case Enum_vsCol.ecolUserHidden
-                c.UserHidden = (vsCol.GetCellCheck(e.Row, e.Col) = C1.Win.C1FlexGrid.CheckEnum.Checked)
+                c.UserHidden = (vsCols.GetCellCheck(e.Row, e.Col) = C1.Win.C1FlexGrid.CheckEnum.Checked)
             Case Enum_vsCol.ecolForeColor
                 c.ForeColor = CType(e.Value, System.Drawing.Color)
                 ' The per-row style named from the row number paints the cell as a colour swatch.
-                vsCol.Styles("Cell-" & e.Row & "ForeColor").BackColor = CType(e.Value, System.Drawing.Color)
+                vsCols.Styles("Cell-" & e.Row & "ForeColor").BackColor = CType(e.Value, System.Drawing.Color)
             Case Enum_vsCol.ecolBackColor
                 c.BackColor = CType(e.Value, System.Drawing.Color)
-                vsCol.Styles("Cell-" & e.Row & "BackColor").BackColor = CType(e.Value, System.Drawing.Color)
+                vsCols.Styles("Cell-" & e.Row & "BackColor").BackColor = CType(e.Value, System.Drawing.Color)
             Case Enum_vsCol.ecolFormat
-                c.Format = Trim(vsCol.Item(e.Row, e.Col))
+                c.Format = Trim(vsCols.Item(e.Row, e.Col))
         End Select
     End Sub
 

@@ -312,8 +312,7 @@ Public Class frmProperty
         With vsItems
             If e.Col <> Enum_Col.colItemValue Then Exit Sub
             Dim cp As clsProperty = .Rows(e.Row).UserData
-            If cp Is Nothing Then
-            Else
+            If Not cp Is Nothing Then
                 If cp.PropertyValue.GetType.Name = "Color" Then
                     e.DrawCell(C1.Win.C1FlexGrid.DrawCellFlags.Background)
                     e.DrawCell(C1.Win.C1FlexGrid.DrawCellFlags.Border)
