@@ -57,7 +57,7 @@ Public Module ModuleCommon
             str = "|"
         End If
         str = str + "符号"
-        ' Walks every integer from Equal to IsFalse, so those members must stay contiguous. A
+        ' Walks every integer from EC_Equal to EC_False, so those members must stay contiguous. A
         ' value in a gap gets an entry with an empty label from GetComparerDesc.
         For I = Enum_Comparer.EC_Equal To Enum_Comparer.EC_False
             ' CType of the Long gives its decimal text. The dropdown hands that text back as

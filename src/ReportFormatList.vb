@@ -68,7 +68,7 @@ Public Class ReportFormatList
         End With
     End Sub
     Private Sub btnModify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnModify.Click
-        Dim mclsReportFormat As New clsReportFormat
+        Dim objReportFormat As New clsReportFormat
         With vs
             If IsEmptyStr(txtFormatName.Text) Then
                 Alert("格式名称不能为空。")
@@ -80,7 +80,7 @@ Public Class ReportFormatList
                 Exit Sub
             End If
             ' The grid text changes only after the database update succeeds.
-            If mclsReportFormat.UpdateFormatName(.Rows(.Row).UserData, txtFormatName.Text) Then
+            If objReportFormat.UpdateFormatName(.Rows(.Row).UserData, txtFormatName.Text) Then
                 .SetData(.Row, Enum_Col.colFormatName, txtFormatName.Text)
             End If
         End With
@@ -99,14 +99,14 @@ Public Class ReportFormatList
     End Sub
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
-        Dim mclsReportFormat As New clsReportFormat
+        Dim objReportFormat As New clsReportFormat
         With vs
             If .Row < .Rows.Fixed Or .Row >= .Rows.Count Then
                 Alert("请选择你要删除的格式名称。")
                 Exit Sub
             End If
             '从数据库中删除
-            If mclsReportFormat.Delete(.Rows(.Row).UserData) Then
+            If objReportFormat.Delete(.Rows(.Row).UserData) Then
                 .RemoveItem(.Row)
             End If
         End With
@@ -118,16 +118,16 @@ Public Class ReportFormatList
             Alert("请输入名称。")
             Exit Sub
         End If
-        Dim mArgs As ApplyFormatEventArgs = New ApplyFormatEventArgs(0, Trim(txtFormatName.Text))
-        RaiseEvent SaveCurrentFormat(Me, mArgs)
+        Dim objArgs As ApplyFormatEventArgs = New ApplyFormatEventArgs(0, Trim(txtFormatName.Text))
+        RaiseEvent SaveCurrentFormat(Me, objArgs)
         ' Reload first so the newly saved entry is in the grid. Only a handler that sets FormatNo
         ' above 0 moves the selection; otherwise the default row chosen by the refresh stays.
         btnRefresh.PerformClick()
         '当前格式号
-        If mArgs.FormatNo > 0 Then
+        If objArgs.FormatNo > 0 Then
             Dim i As Integer
             For i = vs.Rows.Fixed To vs.Rows.Count - 1
-                If vs.Rows.Item(i).UserData = mArgs.FormatNo Then
+                If vs.Rows.Item(i).UserData = objArgs.FormatNo Then
                     vs.Row = i
                     Exit For
                 End If
@@ -136,8 +136,8 @@ Public Class ReportFormatList
     End Sub
 
     Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
-        Dim mclsReportFormat As New clsReportFormat
-        mclsReportFormat.FillvsFlex(Title, vs)
+        Dim objReportFormat As New clsReportFormat
+        objReportFormat.FillvsFlex(Title, vs)
         SetvsRow()
     End Sub
 
